@@ -189,7 +189,7 @@ Public Class Class4X_OneCancer
 
         End Get
     End Property
-    Private Sub SetMyState(E_State As EnumState)
+    Private Sub SetMyState(E_State As EnumState) Implements IOneCancer.SetMyState
         ' The state is written only here; Status is read-only from outside.
         WriteToModel("状态", "数值", E_State)
     End Sub
@@ -286,7 +286,7 @@ Public Class Class4X_OneCancer
         End Set
     End Property
 
-    Public Property MasterList() As List(Of String) Implements IOneCancer.MyMasters
+    Public Property MasterList() As List(Of String) Implements IOneCancer.MasterList
         Get
             ' The link lists live in the table's ExtendedProperties, not in the settings rows, so
             ' they stay with this DataTable object.
@@ -302,7 +302,7 @@ Public Class Class4X_OneCancer
         End Set
     End Property
 
-    Public Property SlaverList() As List(Of String) Implements IOneCancer.MySlavers
+    Public Property SlaverList() As List(Of String) Implements IOneCancer.SlaverList
         Get
             Dim strSerSeperator = CStr(参数属性表.ExtendedProperties("下级"))
             Return UnSerializeSting2ListOfString(strSerSeperator, mySlaverList)
@@ -314,7 +314,7 @@ Public Class Class4X_OneCancer
         End Set
     End Property
 
-    Public Property 同事List() As List(Of String) Implements IOneCancer.MyPartners
+    Public Property 同事List() As List(Of String) Implements IOneCancer.同事List
         Get
             Dim strSerSeperator = CStr(参数属性表.ExtendedProperties("同事"))
             Return UnSerializeSting2ListOfString(strSerSeperator, my同事List)
@@ -627,7 +627,7 @@ Public Class Class4X_OneCancer
     ''' Uses the same settings key and change name as V截取屏坐标X. The win and plain forms of X, Y, W
     ''' and H each share one setting, so writing either form changes both.
     ''' </summary>
-    Public Property V截取屏坐标winX As Double Implements IOneCancer.V截取屏坐标winX
+    Public Property V截取屏坐标winX As Double
         Get
             Return ReadFromModel("V截取屏坐标X", "数值")
         End Get
@@ -637,7 +637,7 @@ Public Class Class4X_OneCancer
         End Set
     End Property
 
-    Public Property V截取屏坐标winY As Double Implements IOneCancer.V截取屏坐标winY
+    Public Property V截取屏坐标winY As Double
         Get
             Return ReadFromModel("V截取屏坐标Y", "数值")
         End Get
@@ -647,7 +647,7 @@ Public Class Class4X_OneCancer
         End Set
     End Property
 
-    Public Property V截取屏winW As Double Implements IOneCancer.V截取屏winW
+    Public Property V截取屏winW As Double
         Get
             Return ReadFromModel("V截取屏W", "数值")
         End Get
@@ -657,7 +657,7 @@ Public Class Class4X_OneCancer
         End Set
     End Property
 
-    Public Property V截取屏winH As Double Implements IOneCancer.V截取屏winH
+    Public Property V截取屏winH As Double
         Get
             Return ReadFromModel("V截取屏H", "数值")
         End Get
@@ -667,7 +667,7 @@ Public Class Class4X_OneCancer
         End Set
     End Property
 
-    Public Property V截取屏坐标X As Double Implements IOneCancer.V截取屏坐标X
+    Public Property V截取屏坐标X As Double
         Get
             Return ReadFromModel("V截取屏坐标X", "数值")
         End Get
@@ -677,7 +677,7 @@ Public Class Class4X_OneCancer
         End Set
     End Property
 
-    Public Property V截取屏坐标Y As Double Implements IOneCancer.V截取屏坐标Y
+    Public Property V截取屏坐标Y As Double
         Get
             Return ReadFromModel("V截取屏坐标Y", "数值")
         End Get
@@ -687,7 +687,7 @@ Public Class Class4X_OneCancer
         End Set
     End Property
 
-    Public Property V截取屏W As Double Implements IOneCancer.V截取屏W
+    Public Property V截取屏W As Double
         Get
             Return ReadFromModel("V截取屏W", "数值")
         End Get
@@ -697,7 +697,7 @@ Public Class Class4X_OneCancer
         End Set
     End Property
 
-    Public Property V截取屏H As Double Implements IOneCancer.V截取屏H
+    Public Property V截取屏H As Double
         Get
             Return ReadFromModel("V截取屏H", "数值")
         End Get
@@ -707,7 +707,7 @@ Public Class Class4X_OneCancer
         End Set
     End Property
 
-    Public Property V截取屏TimeSLength As Double Implements IOneCancer.V截取屏TimeSLength
+    Public Property V截取屏TimeSLength As Double
         Get
             Return ReadFromModel("V截取屏TimeSLength", "数值")
         End Get
@@ -717,7 +717,7 @@ Public Class Class4X_OneCancer
         End Set
     End Property
 
-    Public Property V截取屏TimeSStartPoint As Double Implements IOneCancer.V截取屏TimeSStartPoint
+    Public Property V截取屏TimeSStartPoint As Double
         Get
             Return ReadFromModel("V截取屏TimeSStartPoint", "数值")
         End Get
@@ -727,7 +727,7 @@ Public Class Class4X_OneCancer
         End Set
     End Property
 
-    Public Property V截取屏TimeSEndPoint As Double Implements IOneCancer.V截取屏TimeSEndPoint
+    Public Property V截取屏TimeSEndPoint As Double
         Get
             Return ReadFromModel("V截取屏TimeSEndPoint", "数值")
         End Get

@@ -83,7 +83,7 @@ Public Class ClsExeCMDOne
     ''' <summary>
     ''' 参数属性表
     ''' </summary>
-    Public Property 参数属性表 As DataTable
+    Public Property 参数属性表 As DataTable Implements IOneCancer.参数属性表
         Get
             Return dt参数属性表
         End Get
@@ -94,7 +94,7 @@ Public Class ClsExeCMDOne
             str参数属性表名 = value.TableName
         End Set
     End Property
-    Public Property UIStyleName As String
+    Public Property UIStyleName As String Implements IOneCancer.UIStyleName
         Get
             Return ReadFromModel("UIStyleName", "数值")
         End Get
@@ -310,7 +310,7 @@ Public Class ClsExeCMDOne
     ''' Kept in the table's ExtendedProperties under 上级, not in the 上级 row. Change notification uses
     ''' the interface member name MyMasters.
     ''' </summary>
-    Public Property MasterList As List(Of String) Implements IOneCancer.MyMasters
+    Public Property MasterList As List(Of String) Implements IOneCancer.MasterList
         Get
             Dim strMasters As String
 
@@ -325,7 +325,7 @@ Public Class ClsExeCMDOne
             OnPropertyChanged("MyMasters")
         End Set
     End Property
-    Public Property SlaverList As List(Of String) Implements IOneCancer.MySlavers
+    Public Property SlaverList As List(Of String) Implements IOneCancer.SlaverList
         Get
             Dim strMasters As String
 
@@ -339,7 +339,7 @@ Public Class ClsExeCMDOne
             OnPropertyChanged("MySlavers")
         End Set
     End Property
-    Public Property 同事List As List(Of String) Implements IOneCancer.MyPartners
+    Public Property 同事List As List(Of String) Implements IOneCancer.同事List
         Get
             Dim strMasters As String
 
@@ -354,7 +354,7 @@ Public Class ClsExeCMDOne
         End Set
     End Property
 
-    Public Property UIStyle4Status As List(Of String)
+    Public Property UIStyle4Status As List(Of String) Implements IOneCancer.UIStyle4Status
         Get
             Dim strMasters As String
 
@@ -437,7 +437,7 @@ Public Class ClsExeCMDOne
     End Property
 
     Private dt指令表 As DataTable
-    Public Property 指令表 As DataTable
+    Public Property 指令表 As DataTable Implements IOneCancer.指令表
         Get
             Return dt指令表
         End Get
@@ -455,7 +455,7 @@ Public Class ClsExeCMDOne
     End Property
 
     Private dt词汇表 As DataTable
-    Public Property 词汇表 As DataTable
+    Public Property 词汇表 As DataTable Implements IOneCancer.词汇表
         Get
             Return dt词汇表
         End Get
@@ -470,7 +470,7 @@ Public Class ClsExeCMDOne
     End Property
 
     Private dt通用表 As DataTable
-    Public Property 通用表 As DataTable
+    Public Property 通用表 As DataTable Implements IOneCancer.通用表
         Get
             Return dt通用表
         End Get
@@ -484,18 +484,18 @@ Public Class ClsExeCMDOne
         End Set
     End Property
 
-    Public ReadOnly Property 指令表名 As String
+    Public ReadOnly Property 指令表名 As String Implements IOneCancer.指令表名
         Get
             Return getTableData(Me.str参数属性表名, "指令表名", "数值")
         End Get
     End Property
 
-    Public ReadOnly Property 词汇表名 As String
+    Public ReadOnly Property 词汇表名 As String Implements IOneCancer.词汇表名
         Get
             Return getTableData(Me.str参数属性表名, "词汇表名", "数值")
         End Get
     End Property
-    Public ReadOnly Property 通用表名 As String
+    Public ReadOnly Property 通用表名 As String Implements IOneCancer.通用表名
         Get
             Return getTableData(Me.str参数属性表名, "通用表名", "数值")
         End Get
@@ -503,7 +503,7 @@ Public Class ClsExeCMDOne
     ''' <summary>
     ''' 指令表达式的词汇分隔符
     ''' </summary>
-    Public Property Spliter4Ins As Char
+    Public Property Spliter4Ins As Char Implements IOneCancer.Spliter4Ins
         Get
             ' Without an instruction table, the error is reported and Nothing is returned, which
             ' as a Char is Chr(0). A later Split on it then keeps the expression whole.
@@ -531,7 +531,7 @@ Public Class ClsExeCMDOne
     ''' <summary>
     ''' 词汇表中通用名的分隔符
     ''' </summary>
-    Public Property Spliter4Wds As Char
+    Public Property Spliter4Wds As Char Implements IOneCancer.Spliter4Wds
         Get
             If Me.词汇表 Is Nothing Then
                 RaiseEvent Event_Error2Master(Me, New OneMsgEventArgs("无词汇表无分隔符", "", ""))
@@ -554,7 +554,7 @@ Public Class ClsExeCMDOne
     ''' <summary>
     ''' 词汇表中设置否的逻辑非符
     ''' </summary>
-    Public Property Char4LogicNot As Char
+    Public Property Char4LogicNot As Char Implements IOneCancer.Char4LogicNot
         Get
             If Me.词汇表 Is Nothing Then
                 RaiseEvent Event_Error2Master(Me, New OneMsgEventArgs("无词汇表无逻辑非符", "", ""))
@@ -578,7 +578,7 @@ Public Class ClsExeCMDOne
     ''' <summary>
     ''' 作为DOS_CMD进程对象，它所启动的执行文件的全路径。 
     ''' </summary>
-    Public Property 可执行文件全路径 As String Implements IOneCancer.可执行文件全路径
+    Public Property 可执行文件全路径 As String
         Get
             Return getTableData(Me.str参数属性表名, Cst_文件路径, "数值")
         End Get
@@ -775,7 +775,7 @@ Public Class ClsExeCMDOne
     ''' <summary>
     ''' 不管做什么都要先自检。该方法的要点是作为可执行文件存在 且具备控制权（读取，修改）。
     ''' </summary>
-    Public Function SelfTest() As Boolean
+    Public Function SelfTest() As Boolean Implements IOneCancer.SelfTest
         ' A fallback default path is written back to 可执行文件全路径, so later runs use it directly. The
         ' result is False, with a message box, only when neither file exists.
         Dim blnReturn As Boolean = True
@@ -806,7 +806,7 @@ Public Class ClsExeCMDOne
     ''' no one (empty IDtoWho), are acted on. The incoming message is echoed to Event_Data2Master
     ''' before expansion and again after it.
     ''' </summary>
-    Public Sub RunACommand(ByVal Sender As IOneCancer, ByVal OneMsg As OneMsgEventArgs)
+    Public Sub RunACommand(ByVal Sender As IOneCancer, ByVal OneMsg As OneMsgEventArgs) Implements IOneCancer.RunACommand
         Dim Result As String = ""
         RaiseEvent Event_Data2Master(Me, OneMsg)
         If OneMsg.IDtoWho = Me.ID Or OneMsg.IDtoWho = "" Then

@@ -158,9 +158,9 @@ Partial Public Class ClsExeSerialPort
         StartReady()
 
         If SelfTest() Then
-            SetMyState(EnumState.Exception)
-        Else
             SetMyState(EnumState.Standy)
+        Else
+            SetMyState(EnumState.Exception)
         End If
     End Sub
     ''' <summary>
@@ -168,7 +168,7 @@ Partial Public Class ClsExeSerialPort
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Function SelfTest() As Boolean
+    Function SelfTest() As Boolean Implements IOneCancer.SelfTest
         Return True
     End Function
     ''' <summary>
@@ -441,7 +441,7 @@ Partial Public Class ClsExeSerialPort
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Property 输出文件全路径 As String Implements IOneCancer.输出文件全路径
+    Property 输出文件全路径 As String
         Get
             Return str输出文件全路径
         End Get

@@ -14,10 +14,10 @@ Partial Public Class ClsExeSerialPort
 
     Private WithEvents 串口端口 As SerialPort
 #Region "Event定义"
-    Public Event Event_Data2Master As Module4GlobalData.globAction4OneMsg
-    Public Event Event_Error2Master As Module4GlobalData.globAction4OneMsg
-    Public Event Event_Others2Master As Module4GlobalData.globAction4OneMsg
-    Public Event Event_Order2Slaver As Module4GlobalData.globAction4OneMsg
+    Public Event Event_Data2Master As Module4GlobalData.globAction4OneMsg Implements IOneCancer.Event_Data2Master
+    Public Event Event_Error2Master As Module4GlobalData.globAction4OneMsg Implements IOneCancer.Event_Error2Master
+    Public Event Event_Others2Master As Module4GlobalData.globAction4OneMsg Implements IOneCancer.Event_Others2Master
+    Public Event Event_Order2Slaver As Module4GlobalData.globAction4OneMsg Implements IOneCancer.Event_Order2Slaver
 #End Region
     ''' <summary>
     ''' Joins list items on save and splits them on load, so an item that itself contains '|' comes
@@ -220,7 +220,7 @@ Partial Public Class ClsExeSerialPort
         End If
 
     End Sub
-    Sub RemoveOneException(ByVal TheException As String)
+    Sub RemoveOneException(ByVal TheException As String) Implements IOneCancer.RemoveOneException
         Dim T_ErrorString As String = getTableData(str参数属性表名, "异常", "数值")
         ' The match includes the leading '|'. Replace removes every occurrence, so an exception
         ' added twice is removed in one call.

@@ -427,7 +427,7 @@ Partial Public Class MainWindow
                     AddHandler CType(DeviceCancer, IOneCancer).Event_Others2Master, AddressOf Scheduler_Action4OneMsgOthers
                     ' Every device subscribes to the same Event_Order2Slaver, so each order
                     ' reaches all devices. The OneMsgEventArgs carries the target device ID.
-                    AddHandler Event_Order2Slaver, AddressOf CType(DeviceCancer, IOneCancer).Handler_Order2Me
+                    AddHandler Event_Order2Slaver, Sub(Sender, OneMsg) CType(DeviceCancer, IOneCancer).Handler_Order2Me?.Invoke(Sender, OneMsg)
                     '----------------------------------------------------------
                     setTableData("SystemDevicesTable", DeviceCancer.ID, "显示名", DeviceCancer.显示名)
                     '----------------------------------
@@ -439,7 +439,7 @@ Partial Public Class MainWindow
                     AddHandler CType(DeviceCancer, IOneCancer).Event_Data2Master, AddressOf Scheduler_Action4OneMsgData
                     AddHandler CType(DeviceCancer, IOneCancer).Event_Error2Master, AddressOf Scheduler_Action4OneMsgError
                     AddHandler CType(DeviceCancer, IOneCancer).Event_Others2Master, AddressOf Scheduler_Action4OneMsgOthers
-                    AddHandler Event_Order2Slaver, AddressOf CType(DeviceCancer, IOneCancer).Handler_Order2Me
+                    AddHandler Event_Order2Slaver, Sub(Sender, OneMsg) CType(DeviceCancer, IOneCancer).Handler_Order2Me?.Invoke(Sender, OneMsg)
                     '----------------------------------------------------------
                     setTableData("SystemDevicesTable", DeviceCancer.ID, "显示名", DeviceCancer.显示名)
 
@@ -746,7 +746,7 @@ Partial Public Class MainWindow
         AddHandler CType(oneCancer, IOneCancer).Event_Data2Master, AddressOf On_Action4OneMsgReport
         AddHandler CType(oneCancer, IOneCancer).Event_Error2Master, AddressOf On_Action4OneMsgReport
         AddHandler CType(oneCancer, IOneCancer).Event_Others2Master, AddressOf On_Action4OneMsgReport
-        AddHandler Event_Order2Slaver, AddressOf CType(oneCancer, IOneCancer).Handler_Order2Me
+        AddHandler Event_Order2Slaver, Sub(Sender, OneMsg) CType(oneCancer, IOneCancer).Handler_Order2Me?.Invoke(Sender, OneMsg)
         '向数据库中添加系统配置记录.
         Dim devices = DSSystem.Tables("SystemDevicesTable")
         If Not oneCancer Is Nothing Then
@@ -758,10 +758,10 @@ Partial Public Class MainWindow
             globAllCancers.Add(CType(oneCancer, IOneCancer).ID, oneCancer)
         End If
 
-        If CType(oneCancer, Object).SelfTestOK() Then
-            CType(oneCancer, Object).SetMyState(EnumState.Exception)
+        If CType(oneCancer, IOneCancer).SelfTest() Then
+            CType(oneCancer, IOneCancer).SetMyState(EnumState.Standy)
         Else
-            CType(oneCancer, Object).SetMyState(EnumState.Standy)
+            CType(oneCancer, IOneCancer).SetMyState(EnumState.Exception)
         End If
 
     End Sub

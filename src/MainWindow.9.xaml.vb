@@ -19,8 +19,8 @@ Partial Public Class MainWindow
         Dim columnT扩展名 As New DataColumn("名称", Type.GetType("System.String"))
         ' Column types are found from a type name at run time. Renaming the enum or its namespace
         ' needs the same change in these strings.
-        Dim columnT用户类型 As New DataColumn("用户类型", Type.GetType("Y2022.EnumTFileType"))
-        Dim columnT系统类型 As New DataColumn("系统类型", Type.GetType("Y2022.EnumTFileType"))
+        Dim columnT用户类型 As New DataColumn("用户类型", Type.GetType("Ixroza.EnumTFileType"))
+        Dim columnT系统类型 As New DataColumn("系统类型", Type.GetType("Ixroza.EnumTFileType"))
 
         TFileExtenStructTable.Columns.Add(columnT扩展名)
         TFileExtenStructTable.Columns.Add(columnT用户类型)

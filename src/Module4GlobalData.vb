@@ -62,11 +62,11 @@ Public Module Module4GlobalData
         MsgBox("is me!")
 
     End Sub
-    Private Const strClsExeCMDOneTypeName As String = "Y2022.ClsExeCMDOne" '实例化工作域。针对DOS CMD的命令执行
-    Private Const strClsExeSerialPortTypeName As String = "Y2022.ClsExeSerialPort" '实例化工作域。针对串口通信的执行域
-    Private Const strEnumStateTypeName As String = "Y2022.EnumState" '系统状态参数的数据类型
-    Private Const strEnumActionTypeName As String = "Y2022.EnumAction" '系统状态参数的数据类型
-    Public Const strEnumTFileTypeName As String = "Y2022.EnumTFileType" '系统处理的文件分类清单
+    Private Const strClsExeCMDOneTypeName As String = "Ixroza.ClsExeCMDOne" '实例化工作域。针对DOS CMD的命令执行
+    Private Const strClsExeSerialPortTypeName As String = "Ixroza.ClsExeSerialPort" '实例化工作域。针对串口通信的执行域
+    Private Const strEnumStateTypeName As String = "Ixroza.EnumState" '系统状态参数的数据类型
+    Private Const strEnumActionTypeName As String = "Ixroza.EnumAction" '系统状态参数的数据类型
+    Public Const strEnumTFileTypeName As String = "Ixroza.EnumTFileType" '系统处理的文件分类清单
 
     ''' <summary>
     ''' Pack URIs resolve only when these images are built as resources of the application assembly.
