@@ -182,7 +182,7 @@ Partial Public Class MainWindow
         Else
             Try
                 ''不是文件
-                Dim rgbColor1 As Drawing.Color = ColorTranslator.FromHtml(VCUI背景)
+                Dim rgbColor1 As System.Drawing.Color = ColorTranslator.FromHtml(VCUI背景)
                 ' The System.Drawing colour is copied channel by channel into a WPF colour,
                 ' because WPF brushes need System.Windows.Media.Color.
                 Dim rgbColor As Windows.Media.Color = (System.Windows.Media.Color.FromArgb(rgbColor1.A, rgbColor1.R, rgbColor1.G, rgbColor1.B))
@@ -207,7 +207,7 @@ Partial Public Class MainWindow
     Private Sub btnRevealBackground()
         ''这是缺省UI背景颜色 LOGO的渐变色
         VCUI背景 = "#FFF0F7FF"
-        Dim rgbColor1 As Drawing.Color = ColorTranslator.FromHtml(VCUI背景)
+        Dim rgbColor1 As System.Drawing.Color = ColorTranslator.FromHtml(VCUI背景)
         Dim rgbColor As Windows.Media.Color = (System.Windows.Media.Color.FromArgb(rgbColor1.A, rgbColor1.R, rgbColor1.G, rgbColor1.B))
         Me.Grid4MainSpace.Background = New SolidColorBrush(rgbColor)
     End Sub
@@ -239,7 +239,7 @@ Partial Public Class MainWindow
             V截取屏SaveTo = 默认保存目录
         End If
         ' The fixed device must be registered and be a ClsExeCMDOne, or this cast fails.
-        Dim c1 As ClsExeCMDOne = CType(get_OneCancer(strDAVPptoGetDeviceName), ClsExeCMDOne)
+        Dim c1 As ClsExeCMDOne = CType(OneCancer(strDAVPptoGetDeviceName), ClsExeCMDOne)
         Dim strCMD As String = c1.Get指令的通用表达式(strDAVPptoGetDeviceCMD) '  图片视图复制/缩放/定存副本工具 是 "I_Preview4Test"
         Dim strCMDRemark As String = c1.Get指令的备注(strDAVPptoGetDeviceCMD)
         Dim strExePath As String = c1.输出文件全路径

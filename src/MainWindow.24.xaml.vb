@@ -19,6 +19,6 @@ Imports Ixroza.DBLocal.DAO
 
 Partial Public Class MainWindow
     Inherits System.Windows.Window
-    Implements ComponentModel.INotifyPropertyChanged, IOneCancer
+    Implements System.ComponentModel.INotifyPropertyChanged, IOneCancer
 
 End Class

@@ -1213,6 +1213,42 @@ Partial Public Class MainWindow
 
         End Set
     End Property
+    Public Property VTXT显示屏坐标Y() As Double
+        Get
+            Return ReadFromModel通用表("VTXT显示屏坐标Y", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("VTXT显示屏坐标Y", "数值", value)
+            NotifyPropertyChanged("VTXT显示屏坐标Y")
+        End Set
+    End Property
+    Public Property VTXT显示屏X缩放() As Double
+        Get
+            Return ReadFromModel通用表("VTXT显示屏X缩放", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("VTXT显示屏X缩放", "数值", value)
+            NotifyPropertyChanged("VTXT显示屏X缩放")
+        End Set
+    End Property
+    Public Property VTXT显示屏Y缩放() As Double
+        Get
+            Return ReadFromModel通用表("VTXT显示屏Y缩放", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("VTXT显示屏Y缩放", "数值", value)
+            NotifyPropertyChanged("VTXT显示屏Y缩放")
+        End Set
+    End Property
+    Public Property VTXT显示屏旋转角度() As Double
+        Get
+            Return ReadFromModel通用表("VTXT显示屏旋转角度", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("VTXT显示屏旋转角度", "数值", value)
+            NotifyPropertyChanged("VTXT显示屏旋转角度")
+        End Set
+    End Property
 
 #End Region
 

@@ -35,6 +35,334 @@ Partial Public Class MainWindow
             NotifyPropertyChanged("V截取屏G2V文件扩展名")
         End Set
     End Property
+    Public Property V截取屏坐标X() As Double
+        Get
+            Return ReadFromModel通用表("V截取屏坐标X", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("V截取屏坐标X", "数值", value)
+            NotifyPropertyChanged("V截取屏坐标X")
+        End Set
+    End Property
+    Public Property V截取屏坐标Y() As Double
+        Get
+            Return ReadFromModel通用表("V截取屏坐标Y", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("V截取屏坐标Y", "数值", value)
+            NotifyPropertyChanged("V截取屏坐标Y")
+        End Set
+    End Property
+    Public Property V截取屏W() As Double
+        Get
+            Return ReadFromModel通用表("V截取屏W", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("V截取屏W", "数值", value)
+            NotifyPropertyChanged("V截取屏W")
+        End Set
+    End Property
+    Public Property V截取屏H() As Double
+        Get
+            Return ReadFromModel通用表("V截取屏H", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("V截取屏H", "数值", value)
+            NotifyPropertyChanged("V截取屏H")
+        End Set
+    End Property
+    Public Property V截取屏像素坐标X() As Double
+        Get
+            Return ReadFromModel通用表("V截取屏像素坐标X", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("V截取屏像素坐标X", "数值", value)
+            NotifyPropertyChanged("V截取屏像素坐标X")
+        End Set
+    End Property
+    Public Property V截取屏像素坐标Y() As Double
+        Get
+            Return ReadFromModel通用表("V截取屏像素坐标Y", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("V截取屏像素坐标Y", "数值", value)
+            NotifyPropertyChanged("V截取屏像素坐标Y")
+        End Set
+    End Property
+    Public Property V截取屏像素W() As Double
+        Get
+            Return ReadFromModel通用表("V截取屏像素W", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("V截取屏像素W", "数值", value)
+            NotifyPropertyChanged("V截取屏像素W")
+        End Set
+    End Property
+    Public Property V截取屏像素H() As Double
+        Get
+            Return ReadFromModel通用表("V截取屏像素H", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("V截取屏像素H", "数值", value)
+            NotifyPropertyChanged("V截取屏像素H")
+        End Set
+    End Property
+    Public Property V截取屏TimeSStartPoint() As Double
+        Get
+            Return ReadFromModel通用表("V截取屏TimeSStartPoint", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("V截取屏TimeSStartPoint", "数值", value)
+            NotifyPropertyChanged("V截取屏TimeSStartPoint")
+        End Set
+    End Property
+    Public Property V截取屏TimeSEndPoint() As Double
+        Get
+            Return ReadFromModel通用表("V截取屏TimeSEndPoint", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("V截取屏TimeSEndPoint", "数值", value)
+            NotifyPropertyChanged("V截取屏TimeSEndPoint")
+        End Set
+    End Property
+    Public Property V截取屏TimeSLength() As Double
+        Get
+            Return ReadFromModel通用表("V截取屏TimeSLength", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("V截取屏TimeSLength", "数值", value)
+            NotifyPropertyChanged("V截取屏TimeSLength")
+        End Set
+    End Property
+    Public Property 截取长度undt() As Double
+        Get
+            Return ReadFromModel通用表("截取长度undt", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("截取长度undt", "数值", value)
+            NotifyPropertyChanged("截取长度undt")
+        End Set
+    End Property
+    Public Property V截取屏Status() As Boolean
+        Get
+            Return ReadFromModel通用表("V截取屏Status", "数值")
+        End Get
+        Set(ByVal value As Boolean)
+            WriteToModel通用表("V截取屏Status", "数值", value)
+            NotifyPropertyChanged("V截取屏Status")
+        End Set
+    End Property
+    Public Property V截取屏ShowIsLocked() As Boolean
+        Get
+            Return ReadFromModel通用表("V截取屏ShowIsLocked", "数值")
+        End Get
+        Set(ByVal value As Boolean)
+            WriteToModel通用表("V截取屏ShowIsLocked", "数值", value)
+            NotifyPropertyChanged("V截取屏ShowIsLocked")
+        End Set
+    End Property
+    Public Property V截取屏ShowCFGP_CtrlP() As Boolean
+        Get
+            Return ReadFromModel通用表("V截取屏ShowCFGP_CtrlP", "数值")
+        End Get
+        Set(ByVal value As Boolean)
+            WriteToModel通用表("V截取屏ShowCFGP_CtrlP", "数值", value)
+            NotifyPropertyChanged("V截取屏ShowCFGP_CtrlP")
+        End Set
+    End Property
+    Public Property V截取屏OnFullTimeLength() As Boolean
+        Get
+            Return ReadFromModel通用表("V截取屏OnFullTimeLength", "数值")
+        End Get
+        Set(ByVal value As Boolean)
+            WriteToModel通用表("V截取屏OnFullTimeLength", "数值", value)
+            NotifyPropertyChanged("V截取屏OnFullTimeLength")
+        End Set
+    End Property
+    Public Property V截取屏OnFullViewRange() As Boolean
+        Get
+            Return ReadFromModel通用表("V截取屏OnFullViewRange", "数值")
+        End Get
+        Set(ByVal value As Boolean)
+            WriteToModel通用表("V截取屏OnFullViewRange", "数值", value)
+            NotifyPropertyChanged("V截取屏OnFullViewRange")
+        End Set
+    End Property
+    Public Property V截取屏GifHighQ() As Boolean
+        Get
+            Return ReadFromModel通用表("V截取屏GifHighQ", "数值")
+        End Get
+        Set(ByVal value As Boolean)
+            WriteToModel通用表("V截取屏GifHighQ", "数值", value)
+            NotifyPropertyChanged("V截取屏GifHighQ")
+        End Set
+    End Property
+    Public Property V截取屏GifSizeDef() As Boolean
+        Get
+            Return ReadFromModel通用表("V截取屏GifSizeDef", "数值")
+        End Get
+        Set(ByVal value As Boolean)
+            WriteToModel通用表("V截取屏GifSizeDef", "数值", value)
+            NotifyPropertyChanged("V截取屏GifSizeDef")
+        End Set
+    End Property
+    Public Property V截取屏_VF4gif() As Boolean
+        Get
+            Return ReadFromModel通用表("V截取屏_VF4gif", "数值")
+        End Get
+        Set(ByVal value As Boolean)
+            WriteToModel通用表("V截取屏_VF4gif", "数值", value)
+            NotifyPropertyChanged("V截取屏_VF4gif")
+        End Set
+    End Property
+    Public Property V截取屏_CF4gif() As Boolean
+        Get
+            Return ReadFromModel通用表("V截取屏_CF4gif", "数值")
+        End Get
+        Set(ByVal value As Boolean)
+            WriteToModel通用表("V截取屏_CF4gif", "数值", value)
+            NotifyPropertyChanged("V截取屏_CF4gif")
+        End Set
+    End Property
+    ''' <summary>The output folder: the 输出目录 row that the workers read.</summary>
+    Public Property V截取屏SaveTo() As String
+        Get
+            Return ReadFromModel通用表(Cst_Parameter_输出目录, "数值")
+        End Get
+        Set(ByVal value As String)
+            WriteToModel通用表(Cst_Parameter_输出目录, "数值", value)
+            NotifyPropertyChanged("V截取屏SaveTo")
+        End Set
+    End Property
+    Public Property V截取屏Color4Rect() As String
+        Get
+            Return ReadFromModel通用表("V截取屏Color4Rect", "数值")
+        End Get
+        Set(ByVal value As String)
+            WriteToModel通用表("V截取屏Color4Rect", "数值", value)
+            NotifyPropertyChanged("V截取屏Color4Rect")
+        End Set
+    End Property
+    ''' <summary>One slot a file type (EnumTFileType), kept as one "|"-joined row.</summary>
+    Public Property V截取屏OutTypeSelected() As List(Of String)
+        Get
+            Return New List(Of String)(CStr(ReadFromModel参数属性表("V截取屏OutTypeSelected", "数值")).Split("|"c))
+        End Get
+        Set(ByVal value As List(Of String))
+            WriteToModel参数属性表("V截取屏OutTypeSelected", "数值", String.Join("|", value))
+            NotifyPropertyChanged("V截取屏OutTypeSelected")
+        End Set
+    End Property
+    Public Property V截取屏Dash4Rect() As DoubleCollection
+        Get
+            Dim strDash As String = ReadFromModel通用表("V截取屏Dash4Rect", "数值")
+            If String.IsNullOrEmpty(strDash) Then Return Nothing
+            Return DoubleCollection.Parse(strDash)
+        End Get
+        Set(ByVal value As DoubleCollection)
+            WriteToModel通用表("V截取屏Dash4Rect", "数值", value.ToString(Globalization.CultureInfo.InvariantCulture))
+            NotifyPropertyChanged("V截取屏Dash4Rect")
+        End Set
+    End Property
+    Public Property V选择框X() As Double
+        Get
+            Return ReadFromModel通用表("V选择框X", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("V选择框X", "数值", value)
+            NotifyPropertyChanged("V选择框X")
+        End Set
+    End Property
+    Public Property V选择框Y() As Double
+        Get
+            Return ReadFromModel通用表("V选择框Y", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("V选择框Y", "数值", value)
+            NotifyPropertyChanged("V选择框Y")
+        End Set
+    End Property
+    Public Property V选择框W() As Double
+        Get
+            Return ReadFromModel通用表("V选择框W", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("V选择框W", "数值", value)
+            NotifyPropertyChanged("V选择框W")
+        End Set
+    End Property
+    Public Property V选择框H() As Double
+        Get
+            Return ReadFromModel通用表("V选择框H", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("V选择框H", "数值", value)
+            NotifyPropertyChanged("V选择框H")
+        End Set
+    End Property
+    Public Property V选择框像素X() As Double
+        Get
+            Return ReadFromModel通用表("V选择框像素X", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("V选择框像素X", "数值", value)
+            NotifyPropertyChanged("V选择框像素X")
+        End Set
+    End Property
+    Public Property V选择框像素Y() As Double
+        Get
+            Return ReadFromModel通用表("V选择框像素Y", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("V选择框像素Y", "数值", value)
+            NotifyPropertyChanged("V选择框像素Y")
+        End Set
+    End Property
+    Public Property V选择框像素W() As Double
+        Get
+            Return ReadFromModel通用表("V选择框像素W", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("V选择框像素W", "数值", value)
+            NotifyPropertyChanged("V选择框像素W")
+        End Set
+    End Property
+    Public Property V选择框像素H() As Double
+        Get
+            Return ReadFromModel通用表("V选择框像素H", "数值")
+        End Get
+        Set(ByVal value As Double)
+            WriteToModel通用表("V选择框像素H", "数值", value)
+            NotifyPropertyChanged("V选择框像素H")
+        End Set
+    End Property
+    Public Property V选择框IsVisibility() As Boolean
+        Get
+            Return ReadFromModel通用表("V选择框IsVisibility", "数值")
+        End Get
+        Set(ByVal value As Boolean)
+            WriteToModel通用表("V选择框IsVisibility", "数值", value)
+            NotifyPropertyChanged("V选择框IsVisibility")
+        End Set
+    End Property
+    Public Property V选择框ShowIsLocked() As Boolean
+        Get
+            Return ReadFromModel通用表("V选择框ShowIsLocked", "数值")
+        End Get
+        Set(ByVal value As Boolean)
+            WriteToModel通用表("V选择框ShowIsLocked", "数值", value)
+            NotifyPropertyChanged("V选择框ShowIsLocked")
+        End Set
+    End Property
+    Public Property V选择框类型() As Enum4RegionSelectedType
+        Get
+            Return ReadFromModel通用表("V选择框类型", "数值")
+        End Get
+        Set(ByVal value As Enum4RegionSelectedType)
+            WriteToModel通用表("V选择框类型", "数值", value)
+            NotifyPropertyChanged("V选择框类型")
+        End Set
+    End Property
 #Region "水印参数"
     Public Property V水印IsVisibility() As Boolean
         Get

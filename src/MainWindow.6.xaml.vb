@@ -125,7 +125,7 @@ Partial Public Class MainWindow
         V水印像素H = V水印H * PixBuffer4H
 
         ' 创建出一个实指令。
-        Dim ACmndOneCancer As ClsExeCMDOne = get_OneCancer(strInputTool4TakeSShot)
+        Dim ACmndOneCancer As ClsExeCMDOne = OneCancer(strInputTool4TakeSShot)
         Dim strExeCmdModle As String = ACmndOneCancer.Get指令的通用表达式(strInputTask4TakeSShot)
         Dim strCmdRmk As String = ACmndOneCancer.Get指令的备注(strInputTask4TakeSShot)
         Dim strOutPutFilePath As String = ACmndOneCancer.输出文件全路径
@@ -151,7 +151,7 @@ Partial Public Class MainWindow
                 V截取屏SaveTo = 默认保存目录
             End If
             ' 创建出一个实指令。
-            Dim ACmndOneCancer As ClsExeCMDOne = get_OneCancer(strInputTool4TakeSShot)
+            Dim ACmndOneCancer As ClsExeCMDOne = OneCancer(strInputTool4TakeSShot)
             Dim strExeCmdModle As String = ACmndOneCancer.Get指令的通用表达式(strInputTask4TakeSShot)
             Dim strCmdRmk As String = ACmndOneCancer.Get指令的备注(strInputTask4TakeSShot)
             Dim strOutPutFilePath As String = ACmndOneCancer.输出文件全路径
@@ -177,7 +177,7 @@ Partial Public Class MainWindow
                 V截取屏SaveTo = 默认保存目录
             End If
             ' 创建出一个实指令。
-            Dim ACmndOneCancer As ClsExeCMDOne = get_OneCancer(strInputTool4TakeSShot)
+            Dim ACmndOneCancer As ClsExeCMDOne = OneCancer(strInputTool4TakeSShot)
             Dim strExeCmdModle As String = ACmndOneCancer.Get指令的通用表达式(strInputTask4TakeSShot)
             Dim strCmdRmk As String = ACmndOneCancer.Get指令的备注(strInputTask4TakeSShot)
             Dim strOutPutFilePath As String = ACmndOneCancer.输出文件全路径
@@ -233,7 +233,7 @@ Partial Public Class MainWindow
 
         '  当指令生成的图片异常的时候，需要指令对图片直接进行处理，而不是生成一个视频再把视频输出为图片，后者会产生缩放。
         ' 创建出一个实指令。
-        Dim ACmndOneCancer As ClsExeCMDOne = get_OneCancer(strInputTool4TakeSShot)
+        Dim ACmndOneCancer As ClsExeCMDOne = OneCancer(strInputTool4TakeSShot)
         Dim strExeCmdModle As String = ACmndOneCancer.Get指令的通用表达式(strInputTask4TakeSShot)
         Dim strCmdRmk As String = ACmndOneCancer.Get指令的备注(strInputTask4TakeSShot)
         Dim strOutPutFilePath As String = ACmndOneCancer.输出文件全路径

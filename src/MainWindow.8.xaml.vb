@@ -333,7 +333,7 @@ Partial Public Class MainWindow
                 Exit Sub
             End If
 
-            MainWindow.Action4PreFileInFileList()
+            Action4PreFileInFileList()
             Exit Sub
 
         ElseIf PosX.X > W3th Then
@@ -344,7 +344,7 @@ Partial Public Class MainWindow
             End If
 
 
-            MainWindow.Action4NextFileInFileList()
+            Action4NextFileInFileList()
         End If
 
 
@@ -669,7 +669,7 @@ Partial Public Class MainWindow
     End Sub
 
 
-    Sub On_Action4OneMsgReportT(Sender As IOneCancer, OneMsg As OneMsgEventArgs) Implements IOneCancer.On_Action4OneMsgReportT
+    Sub On_Action4OneMsgReportT(Sender As IOneCancer, OneMsg As OneMsgEventArgs)
         MsgBox("hello me!")
     End Sub
 End Class

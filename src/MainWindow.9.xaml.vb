@@ -312,7 +312,7 @@ Partial Public Class MainWindow
         ' through its default view, so the filter and the CurrentChanged handler apply to all of
         ' them.
         FilesListView4OP = System.Windows.Data.CollectionViewSource.GetDefaultView(ListBox4FoldFiles.ItemsSource)
-        FilesListView4OP.Filter = AddressOf Filter4FilsInFold
+        FilesListView4OP.Filter = AddressOf IsShowingFile4Filter
         AddHandler FilesListView4OP.CurrentChanged, AddressOf ListBox4FoldFiles_CurrentChanged
 
         ListBox4MultiFileShow.ItemsSource = FileViewModeList4View

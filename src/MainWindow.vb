@@ -142,7 +142,7 @@ Partial Public Class MainWindow
     ''' <summary>
     ''' 从公共的数据分发站读数据
     ''' </summary>
-    Function ReadFromModel(ByVal strKey As String, ByVal strValueName As String) As Object Implements IOneCancer.ReadFromModel
+    Function ReadFromModel(ByVal strKey As String, ByVal strValueName As String) As Object
         ' Reads go to the table whose name the 参数属性表 setter recorded.
         Return getTableData(str参数属性表名, strKey, strValueName)
     End Function
@@ -151,7 +151,7 @@ Partial Public Class MainWindow
     ''' <summary>
     ''' 向公共的数据分发站中写入数据
     ''' </summary>
-    Sub WriteToModel(ByVal strKey As String, ByVal strValueName As String, ByVal Value As Object) Implements IOneCancer.WriteToModel
+    Sub WriteToModel(ByVal strKey As String, ByVal strValueName As String, ByVal Value As Object)
 
         ' Writes go to the same table as ReadFromModel.
         setTableData(str参数属性表名, strKey, strValueName, Value)
@@ -218,7 +218,7 @@ Partial Public Class MainWindow
         End Set
     End Property
 
-    Public Property UIStyleName As String
+    Public Property UIStyleName As String Implements IOneCancer.UIStyleName
         Get
             Return CStr(ReadFromModel("UIStyleName", "数值"))
         End Get
@@ -303,7 +303,7 @@ Partial Public Class MainWindow
             Return StateNo
         End Get
     End Property
-    Private Sub SetMyState(ByVal E_State As EnumState)
+    Private Sub SetMyState(ByVal E_State As EnumState) Implements IOneCancer.SetMyState
         ' The state is written as the same EnumState value after the CStr conversion.
         Dim StateNo As EnumState = CStr(E_State)
         setTableData(str参数属性表名, "状态", "数值", StateNo)
@@ -330,7 +330,7 @@ Partial Public Class MainWindow
         strValue += "|" & TheException
         setTableData(str参数属性表名, "异常", "数值", strValue)
     End Sub
-    Public Sub RemoveOneException(ByVal TheException As String)
+    Public Sub RemoveOneException(ByVal TheException As String) Implements IOneCancer.RemoveOneException
         Dim strValue As String = getTableData(str参数属性表名, "异常", "数值")
         Dim strSub As String = "|" & TheException
         If strValue.Contains(strSub) Then
@@ -354,7 +354,7 @@ Partial Public Class MainWindow
             NotifyPropertyChanged("PowerOnOff")
         End Set
     End Property
-    Public Property 职务 As String
+    Public Property 职务 As String Implements IOneCancer.职务
         Get
             ' The getter always returns "BOSS". The setter ignores the assigned value and
             ' writes "BOSS" to the 备注 row.
@@ -365,7 +365,7 @@ Partial Public Class MainWindow
             NotifyPropertyChanged("职务")
         End Set
     End Property
-    Public Property IN4Processing As String
+    Public Property IN4Processing As String Implements IOneCancer.IN4Processing
         Get
             Return CStr(ReadFromModel("IN", "数值"))
         End Get
@@ -374,7 +374,7 @@ Partial Public Class MainWindow
             NotifyPropertyChanged("IN4Processing")
         End Set
     End Property
-    Public Property Out4Processed As String
+    Public Property Out4Processed As String Implements IOneCancer.Out4Processed
         Get
             Return CStr(ReadFromModel("OUT", "数值"))
         End Get
@@ -447,7 +447,7 @@ Partial Public Class MainWindow
     ''' <summary>
     ''' 各状态对应的显示样式
     ''' </summary>
-    Public Property UIStyle4Status As List(Of String)
+    Public Property UIStyle4Status As List(Of String) Implements IOneCancer.UIStyle4Status
         Get
 
 
@@ -685,12 +685,12 @@ Partial Public Class MainWindow
     End Sub
 
 
-    Public Function ReadFromModel参数属性表(ByVal strKey As String, ByVal strValueName As String) As Object Implements IOneCancer.ReadFromModel参数属性表
+    Public Function ReadFromModel参数属性表(ByVal strKey As String, ByVal strValueName As String) As Object
         Return getTableData(str参数属性表名, strKey, strValueName)
     End Function
 
 
-    Public Sub WriteToModel参数属性表(ByVal strKey As String, ByVal strValueName As String, ByVal Value As Object) Implements IOneCancer.WriteToModel参数属性表
+    Public Sub WriteToModel参数属性表(ByVal strKey As String, ByVal strValueName As String, ByVal Value As Object)
 
         setTableData(str参数属性表名, strKey, strValueName, Value)
     End Sub

@@ -407,6 +407,28 @@ Public Class visAnd3MultiVisibilityConverter
     End Function
 End Class
 
+''' <summary>
+''' The position function through two points: values are X, X1, Y1, X2, Y2, and the result is the
+''' Y of the line through (X1, Y1) and (X2, Y2) at X, rounded to a whole number.
+''' </summary>
+Public Class IntXi2Y4PositionFunctionPositionMultiConverter
+
+    Implements IMultiValueConverter
+
+    Public Function Convert(values() As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements IMultiValueConverter.Convert
+        Try
+            Dim X As Double = values(0), X1 As Double = values(1), Y1 As Double = values(2), X2 As Double = values(3), Y2 As Double = values(4)
+            Return CInt(Math.Round(Y1 + (X - X1) * (Y2 - Y1) / (X2 - X1)))
+        Catch ex As Exception
+            Return DependencyProperty.UnsetValue
+        End Try
+    End Function
+
+    Public Function ConvertBack(value As Object, targetTypes() As Type, parameter As Object, culture As Globalization.CultureInfo) As Object() Implements IMultiValueConverter.ConvertBack
+        Throw New NotImplementedException()
+    End Function
+End Class
+
 Public Class strParameterTableName2ParDataViewConverter
     Implements IValueConverter
 
