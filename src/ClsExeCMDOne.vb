@@ -927,9 +927,9 @@ Public Class ClsExeCMDOne
         SetTableValue4ParametersTable(mySchemaTB, "同事", "")
         SetTableValue4ParametersTable(mySchemaTB, "下级", "")
 
-        SetTableValue4ParametersTable(mySchemaTB, "状态", "")
+        SetTableValue4ParametersTable(mySchemaTB, "状态", "0")
         SetTableValue4ParametersTable(mySchemaTB, "异常", "")
-        SetTableValue4ParametersTable(mySchemaTB, "PowerOnOff", "")
+        SetTableValue4ParametersTable(mySchemaTB, "PowerOnOff", "False")
 
         SetTableValue4ParametersTable(mySchemaTB, "接收ORDER", "")
         SetTableValue4ParametersTable(mySchemaTB, "接收DATA", "")

@@ -40,10 +40,10 @@ Partial Public Class ClsExeSerialPort
         SetTableValue4ParametersTable(dt_EmptyDefaultTable, "上级", "")
         SetTableValue4ParametersTable(dt_EmptyDefaultTable, "同事", "")
         SetTableValue4ParametersTable(dt_EmptyDefaultTable, "下级", "")
-        SetTableValue4ParametersTable(dt_EmptyDefaultTable, "状态", "")
+        SetTableValue4ParametersTable(dt_EmptyDefaultTable, "状态", "0")
         SetTableValue4ParametersTable(dt_EmptyDefaultTable, "异常", "")
 
-        SetTableValue4ParametersTable(dt_EmptyDefaultTable, "PowerOnOff", "")
+        SetTableValue4ParametersTable(dt_EmptyDefaultTable, "PowerOnOff", "False")
 
         SetTableValue4ParametersTable(dt_EmptyDefaultTable, "接收ORDER", "")
         SetTableValue4ParametersTable(dt_EmptyDefaultTable, "接收DATA", "")

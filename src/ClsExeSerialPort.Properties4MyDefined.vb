@@ -317,7 +317,7 @@ Partial Public Class ClsExeSerialPort
             ' rows. Until a setter stores a value the property is Nothing, and splitting it
             ' throws.
             Dim tempString As String = DirectCast(参数属性表.ExtendedProperties("上级"), String)
-            Return UnSerializeSting2ListOfString(tempString, mySlaverList)
+            Return UnSerializeSting2ListOfString(tempString, myMasterList)
         End Get
         Set(value As List(Of String))
             ' Stored joined with '|'. An empty list stores "", which reads back as one empty item.
@@ -352,7 +352,7 @@ Partial Public Class ClsExeSerialPort
     Property 同事List As List(Of String) Implements IOneCancer.同事List
         Get
             Dim tempString As String = DirectCast(参数属性表.ExtendedProperties("同事"), String)
-            Return UnSerializeSting2ListOfString(tempString, mySlaverList)
+            Return UnSerializeSting2ListOfString(tempString, my同事List)
         End Get
         Set(value As List(Of String))
             Dim strTemp As String = SerializeListOfString2String(value)

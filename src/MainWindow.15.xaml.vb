@@ -198,7 +198,7 @@ Partial Public Class MainWindow
 
                 End Select
 
-                Dim indexItemPosition = VC当前文件索引
+                Dim indexItemPosition = VC当前选中索引
                 Dim ThumbnailNow As clsFileThumbnailInfo
                 Dim FileNow As New clsOneOnShow
 

@@ -446,6 +446,7 @@ Partial Public Class MainWindow
 
         ' AddHandler adds a new handler on each call, so this should run once or ticks will fire
         ' twice.
+        tmrUDAVProgress = New DispatcherTimer
         AddHandler tmrUDAVProgress.Tick, New EventHandler(AddressOf UDAVProgress_Tick)
         tmrUDAVProgress.Interval = TimeSpan.FromSeconds(1)  ' 1 秒执行一次
     End Sub
@@ -549,6 +550,7 @@ Partial Public Class MainWindow
     Private Sub InitMEPlay()
 
         ' As with the UD timer, this must be added once only.
+        tmrAVProgress = New DispatcherTimer
         AddHandler tmrAVProgress.Tick, New EventHandler(AddressOf AVProgress_Tick)
         tmrAVProgress.Interval = TimeSpan.FromSeconds(1)  ' 1 秒执行一次
     End Sub
@@ -625,6 +627,7 @@ Partial Public Class MainWindow
     Private Sub InitSubMEPlay()
 
         ' Called once at setup. It also resets repeat to on and the counter to 0.
+        tmrSubAVProgress = New DispatcherTimer
         AddHandler tmrSubAVProgress.Tick, New EventHandler(AddressOf SubAVProgress_Tick)
         tmrSubAVProgress.Interval = TimeSpan.FromSeconds(1)  ' 1 秒执行一次
         V副屏IsPlayRepeat = True

@@ -468,10 +468,10 @@ Partial Public Class MainWindow
 
     Public Property V当前目录 As String
         Get
-            Return ReadFromModel通用表(Cst_V_当前目录, "")
+            Return ReadFromModel通用表(Cst_V_当前目录, "数值")
         End Get
         Set(ByVal value As String)
-            WriteToModel通用表(Cst_V_当前目录, "", value)
+            WriteToModel通用表(Cst_V_当前目录, "数值", value)
             Me.NotifyPropertyChanged(NameOf(V当前目录))
         End Set
     End Property

@@ -1011,14 +1011,14 @@ Partial Public Class MainWindow
 
     Public Property VTaskItemsNumber4Failure As Integer
         Get
-            Return ReadFromModel通用表("VTaskItemsNumber4Done", "数值")
+            Return ReadFromModel通用表("VTaskItemsNumber4Failure", "数值")
         End Get
         Set(ByVal value As Integer)
             '值域
-            Me.WriteToModel通用表("VTaskItemsNumber4Done", "数值", value)
+            Me.WriteToModel通用表("VTaskItemsNumber4Failure", "数值", value)
 
             '属性改变通知（多个同时改变）
-            NotifyPropertyChanged("VTaskItemsNumber4Done")
+            NotifyPropertyChanged("VTaskItemsNumber4Failure")
 
         End Set
     End Property

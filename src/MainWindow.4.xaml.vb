@@ -972,6 +972,8 @@ Partial Public Class MainWindow
     ''' must run after the window's visual tree is built.
     ''' </summary>
     Public Sub InitFourThumbs()
+        ScaleXMin = 0.1
+        ScaleXMax = 10.0
         handler4video = New ClsDisplayAreaAdorner(Me.ME4AVPlayNow)
         adrDisplayAreaAdorner4Video = AdornerLayer.GetAdornerLayer(ME4AVPlayNow)
         adrDisplayAreaAdorner4Video.Add(handler4video)

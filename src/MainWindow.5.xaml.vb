@@ -573,7 +573,7 @@ Partial Public Class MainWindow
                 End If
                 CenterPoin = ctl4ar.TranslatePoint(New Point(ctl4ar.RenderSize.Width / 2, ctl4ar.RenderSize.Height / 2), Me)
                 Dim mouseVector As Vector = Point.Subtract(pntNewWin, CenterPoin)
-                Dim StartAng = VAV显示屏旋转角度
+                Dim StartAng = V联合显示屏旋转角度
                 ' Vector.AngleBetween gives a signed angle in degrees between -180 and 180. With
                 ' the start vector (100,0) and the mouse vector (0,100) it returns 90, which is
                 ' clockwise on screen because Y grows downward.

@@ -625,6 +625,7 @@ Partial Public Class MainWindow
 
     ''''任务栏函数''''任务鳌''''任务螃蟹''''TaskBar''''任务栏
     Private Sub InitTaskCrab()
+        AppPublicHorn = New System.Media.SoundPlayer
         ' The XPath is matched literally, spelling included. If the node is missing, xeTasksList
         ' is Nothing and GetAttribute throws. A missing attribute returns an empty string, and
         ' converting that to Integer throws.

@@ -311,6 +311,15 @@ Partial Public Class MainWindow
 
 
     Private Sub IniClippingScreen()
+        CVVideoExtender = New List(Of String)({".mp4", ".avi", ".mkv", ".mov", ".wmv"})
+        CVList截取屏Img2Out = New List(Of String)({"图片"})
+        CVList截取屏Gif2Out = New List(Of String)({"GIF", "视频"})
+        CVList截取屏Video2Out = New List(Of String)({"当前图", "帧列图", "GIF", "视频", "音频"})
+        CVList截取屏Audio2Out = New List(Of String)({"音频", "人声"})
+        CVList截取屏Txt2Out = New List(Of String)({"文本"})
+        CVList截取屏Other2Out = New List(Of String)({""})
+        ' Item 0 is empty: CmbBox4DefineTimeLength_SelectionChanged goes back to it after each choice.
+        CVList截取屏DefTimeLength = New List(Of String)({"", "全长", "1s", "2s", "3s", "9s", "10s", "13s", "1min"})
         Dim nUserChoices = V截取屏OutTypeSelected
         CV截取屏OutItemString = nUserChoices
         V截取屏ShowCFGP_CtrlP = True
@@ -739,7 +748,7 @@ Partial Public Class MainWindow
             V截取屏H = V截取屏H + strDifferH
         Else
             If new_H < Grid4ClippingScreenBoard.MinHeight Then
-                V截取屏H = Grid4RegionSelected.MinHeight
+                V截取屏H = Grid4ClippingScreenBoard.MinHeight
             Else
                 V截取屏H = new_H
             End If
@@ -751,7 +760,7 @@ Partial Public Class MainWindow
             V截取屏W = V截取屏W + strDifferX
         Else
             If new_W < Grid4ClippingScreenBoard.MinWidth Then
-                strDifferX = V截取屏W - Grid4RegionSelected.MinWidth
+                strDifferX = V截取屏W - Grid4ClippingScreenBoard.MinWidth
                 V截取屏坐标X = V截取屏坐标X + strDifferX
                 V截取屏W = Grid4ClippingScreenBoard.MinWidth
             Else

@@ -179,6 +179,7 @@ Partial Public Class MainWindow
     ''' for 3 s gives 6 ticks, which is 12 s back.
     ''' </summary>
     Private Sub Init_TadjClock()
+        TadjClock = New DispatcherTimer
         AddHandler TadjClock.Tick, AddressOf dispatcheradjTimer_Tick
         TadjClock.Interval = TimeSpan.FromSeconds(0.5)
     End Sub
@@ -381,6 +382,7 @@ Partial Public Class MainWindow
     ''' One file per second in the direction held by bnlIsForward.
     ''' </summary>
     Private Sub initAutoPlayNextImage()
+        TClock = New DispatcherTimer
         AddHandler TClock.Tick, AddressOf dispatcherTimer_Tick
 
         TClock.Interval = TimeSpan.FromSeconds(1.0)
@@ -481,6 +483,7 @@ Partial Public Class MainWindow
         InitIOConnection()
         InitFourThumbs()
         InitUDMEPlay()
+        InitMEPlay()
         InitSubMEPlay()
         initAutoPlayNextImage()
         InitTaskCrab()

@@ -307,6 +307,9 @@ Partial Public Class MainWindow
         End If
 
         '创建缩略图的数据设置
+        FileThumbnailList4Display = New System.Collections.ObjectModel.ObservableCollection(Of clsFileThumbnailInfo)
+        FileViewModeList4View = New System.Collections.ObjectModel.ObservableCollection(Of clsFileThumbnailInfo)
+        InSourcesOfApp = New System.Collections.ObjectModel.ObservableCollection(Of Object)
         ListBox4FoldFiles.ItemsSource = FileThumbnailList4Display
         ' GetDefaultView returns the one view shared by everything bound to this collection
         ' through its default view, so the filter and the CurrentChanged handler apply to all of
@@ -464,19 +467,12 @@ Partial Public Class MainWindow
         intFilesNumber4Display = 0
         intIndex4FlodFiles = 0
         '计算数量
-        Dim 动图数4Display As Integer
-        Dim 图片数4Display As Integer
-        Dim 视频数4Display As Integer
-        Dim 音频数4Display As Integer
-        Dim 文档数4Display As Integer
-        Dim 其他数4Display As Integer
-
-        动图数4Display = 0
-        图片数4Display = 0
-        视频数4Display = 0
-        音频数4Display = 0
-        文档数4Display = 0
-        其他数4Display = 0
+        int动图数4Display = 0
+        int图片数4Display = 0
+        int视频数4Display = 0
+        int音频数4Display = 0
+        int文档数4Display = 0
+        int其他数4Display = 0
 
         '遍历文件文件构建缩略图
         '文件夹下面所有支持的文件--排除"ThumbnailD"例外

@@ -408,7 +408,7 @@ Partial Public Class MainWindow
     ''' <summary>
     ''' 我可以操控者的构件和标识位置
     ''' </summary>
-    Dim mySlaverList As List(Of String)
+    Dim mySlaverList As New List(Of String)
     Public Property SlaverList As List(Of String) Implements IOneCancer.SlaverList
         Get
             ' If the "下级" key was never written, strValue is Nothing and the split in
@@ -432,7 +432,7 @@ Partial Public Class MainWindow
     Public Property 同事List As List(Of String) Implements IOneCancer.同事List
         Get
             Dim strValue As String = 参数属性表.ExtendedProperties("同事")
-            Return UnSerializeSting2ListOfString(strValue, mySlaverList)
+            Return UnSerializeSting2ListOfString(strValue, my同事List)
 
         End Get
         Set(ByVal value As List(Of String))
@@ -443,7 +443,7 @@ Partial Public Class MainWindow
         End Set
     End Property
 
-    Dim myUIStyle4Status As List(Of String)
+    Dim myUIStyle4Status As New List(Of String)
     ''' <summary>
     ''' 各状态对应的显示样式
     ''' </summary>

@@ -48,7 +48,7 @@ Partial Public Class MainWindow
     ''' </summary>
     Private myMasterList As List(Of String)
 
-    Private my同事List As List(Of String)
+    Private my同事List As New List(Of String)
 
     Private dt指令表 As DataTable
 

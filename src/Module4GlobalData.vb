@@ -115,8 +115,7 @@ Public Module Module4GlobalData
     Public Const glob文件信息板之视频文件信息分辨率像素宽XPath As String = "/AppUserConofig/MainWinUI/FileInfoBoard/视频文件项/分辨率像素宽"
     Public Const glob文件信息板之视频文件信息帧率XPath As String = "/AppUserConofig/MainWinUI/FileInfoBoard/视频文件项/帧率"
     ''' <summary>
-    ''' The default user document has no FileListBoard or TaskManagerBar. This path and the task bar
-    ''' paths below therefore select nothing until such nodes are added to the document.
+    ''' BuildANewUserConfig writes the FileListBoard and TaskManagerBar nodes these paths select.
     ''' </summary>
     Public Const glob文件列表输出端口XPath As String = "/AppUserConofig/MainWinUI/FileListBoard/OutputPorts" '输出端口设置项列表
     Public Const glob输入端口Name As String = "Name" '输入端口设置项列表项名称
@@ -336,9 +335,9 @@ Public Module Module4GlobalData
         CreateNewRow4ParametersTable(dt, Cst_上级, "")
         CreateNewRow4ParametersTable(dt, Cst_同事, "")
         CreateNewRow4ParametersTable(dt, Cst_下级, "")
-        CreateNewRow4ParametersTable(dt, Cst_CardStatus, "")
+        CreateNewRow4ParametersTable(dt, Cst_CardStatus, "0")
         CreateNewRow4ParametersTable(dt, Cst_Exceptions, "") '系统异常
-        CreateNewRow4ParametersTable(dt, Cst_PowerOnOff, "")
+        CreateNewRow4ParametersTable(dt, Cst_PowerOnOff, "False")
 
         CreateNewRow4ParametersTable(dt, Cst_接收ORDER, "")
         CreateNewRow4ParametersTable(dt, Cst_接收DATA, "")
@@ -511,20 +510,24 @@ Public Module Module4GlobalData
         dr(Cst_column_名称) = "当前文件之全路径名"
         dr(Cst_column_数值) = ""
         dr(Cst_column_备注) = "当前使用的文件全路径"
+        dt.Rows.Add(dr)
         dr = dt.NewRow
         dr(Cst_column_名称) = "当前文件之目录"
         dr(Cst_column_数值) = ""
         dr(Cst_column_备注) = "当前使用文件的所在目录"
+        dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr(Cst_column_名称) = "当前文件之带扩展名的文件名"
         dr(Cst_column_数值) = ""
         dr(Cst_column_备注) = "当前使用文件的文件名，只去掉目录"
+        dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr(Cst_column_名称) = "当前文件之只文件名"
         dr(Cst_column_数值) = ""
         dr(Cst_column_备注) = "当前使用文件的文件名，去掉目录和扩展名后缀"
+        dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr(Cst_column_名称) = "当前文件之扩展名"
@@ -1298,7 +1301,7 @@ Public Module Module4GlobalData
         End Try
 
         Try
-            ' Both worker parameter tables come from ClsExeCMDOne's own builder, not from the one
+            ' Each worker's parameter table comes from its own class's builder, not from the one
             ' in this module.
             dtParaCMD = ClsExeCMDOne.BuildEmptyDefaultParametersTable(strTableMameParaCMD) '装配参数表
 
@@ -1352,7 +1355,7 @@ Public Module Module4GlobalData
         End Try
         Try
 
-            dtParaSRL = ClsExeCMDOne.BuildEmptyDefaultParametersTable(strTableMameParaSRL)
+            dtParaSRL = ClsExeSerialPort.BuildEmptyDefaultParametersTable(strTableMameParaSRL)
 
             dtParaSRL.DefaultView.AllowEdit = True
             dtParaSRL.DefaultView.AllowNew = True
@@ -1390,6 +1393,12 @@ Public Module Module4GlobalData
         ' The global object is replaced rather than cleared. Anything still holding the previous
         ' XmlDocument, such as a provider bound earlier, keeps the old content.
         XmlDoc4UserConfig = New XmlDocument
+        ' The screens a file or a task result can be sent to; ShowName is the CheckBox's text.
+        Dim strOutputPorts As String = ""
+        For Each Port In {"EMainScreen|联合显示屏|True", "ESubScr|副显示屏|False", "ESubScrII|副显示屏II|False"}
+            Dim P = Port.Split("|"c)
+            strOutputPorts &= "<Port " & glob输入端口Name & "=""" & P(0) & """ ShowName=""" & P(1) & """ " & glob输入端口IsChecked & "=""" & P(2) & """/>"
+        Next
 
         ' The root element name must stay spelled exactly as it is here. Every glob...XPath
         ' constant starts with /AppUserConofig and selects nothing under any other root. Malformed
@@ -1544,6 +1553,15 @@ Public Module Module4GlobalData
 "</当前文件大小> " & vbCrLf &
 "</其他文件项> " & vbCrLf &
 "</FileInfoBoard> " & vbCrLf &
+"<FileListBoard><OutputPorts>" & strOutputPorts & "</OutputPorts></FileListBoard> " & vbCrLf &
+"<TaskManagerBar> " & vbCrLf &
+"<TasksList " & glob任务栏MaxTaskNumberName & "=""" & glob任务栏DefaultMaxTaskNumber & """/> " & vbCrLf &
+"<TaskRunningList " & glob任务栏MaxTaskNumberName & "=""" & glob任务栏DefaultMaxOtherTaskNumber & """/> " & vbCrLf &
+"<TaskDoneList " & glob任务栏MaxTaskNumberName & "=""" & glob任务栏DefaultMaxOtherTaskNumber & """/> " & vbCrLf &
+"<InteriorTasksList " & glob任务栏MaxTaskNumberName & "=""" & glob任务栏DefaultMaxTaskNumber & """/> " & vbCrLf &
+"<TheRunningInteriorTasks " & glob任务栏MaxTaskNumberName & "=""" & glob任务栏DefaultMaxTaskNumber & """/> " & vbCrLf &
+"<OutputPorts>" & strOutputPorts & "</OutputPorts> " & vbCrLf &
+"</TaskManagerBar> " & vbCrLf &
 "</MainWinUI> " & vbCrLf &
 "</AppUserConofig>")
 
