@@ -6,6 +6,7 @@ Class Application
     ' 启动时发生。  使用此事件，对 StartupUri 中指定的窗口进行开始实例化和初始设置。   
     Private Sub Application_Startup(sender As Object, e As StartupEventArgs) Handles MyBase.Startup
         IniSourceData()  '读取保存的数据
+        Resources("TestAction") = New globAction4OneMsg(AddressOf testMe)
     End Sub
 
     ' 发生应用程序级的未处理异常时发生。

@@ -1257,6 +1257,8 @@ Public Module Module4GlobalData
             setTableData(dtPara.TableName, "VCImageShowMode", Cst_column_数值, "1")
             setTableData(dtPara.TableName, "VCSeconds4AutoFileFlip", Cst_column_数值, "1")
             setTableData(dtPara.TableName, "VCHalfNumberOfFilesInView", Cst_column_数值, "8")
+            ' application.xaml starts with the zh-cn dictionary.
+            setTableData(dtPara.TableName, "VApp当前语言", Cst_column_数值, "zh-cn")
             ' Split on | this gives six empty entries.
             setTableData(dtPara.TableName, "V截取屏OutTypeSelected", Cst_column_数值, "|||||")
 
