@@ -527,6 +527,13 @@ Partial Public Class MainWindow
         Dim RB As RadioButton = DirectCast(sender, RadioButton)
         ' ToolTip is an Object; the & operator converts it to its string form for the label.
         TextBlk4ShowTooltip.Text = "[ " & RB.ToolTip & " ]"
+        ' Each button's Tag names its Enum4RegionSelectedType.
+        V选择框类型 = [Enum].Parse(GetType(Enum4RegionSelectedType), RB.Tag)
+    End Sub
+
+    Private Sub RadB4WaterMarkSeled_Checked(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles RadB4TextWaterMarkSeled.Checked, RadB4ImageWaterMarkSeled.Checked, RadB4VideoWaterMarkSeled.Checked
+        ' Each button's Tag names its Enum4WaterMarkType.
+        V水印类型 = [Enum].Parse(GetType(Enum4WaterMarkType), DirectCast(sender, RadioButton).Tag)
     End Sub
 
     Private Sub IniUSBCamera()
