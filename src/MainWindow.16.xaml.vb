@@ -317,6 +317,7 @@ Partial Public Class MainWindow
         ' text keep their earlier values.
         If ME4UDAVPlayNow.NaturalDuration.HasTimeSpan Then
             Sld4UDAVPlayTime.Maximum = ME4UDAVPlayNow.NaturalDuration.TimeSpan.TotalSeconds '设置滑动块的最大值
+            WriteToModel通用表("F_当前文件时间总长秒值", "数值", CInt(Sld4UDAVPlayTime.Maximum)) '等长切割读整秒
 
             ' The backslash escapes the colon in the TimeSpan format. There is no days part, so 25
             ' hours shows as 01:00:00.

@@ -508,6 +508,7 @@ Partial Public Class MainWindow
         End Get
         Set(ByVal value As String)
             WriteToModel通用表(NameOf(V当前文件名), "数值", value)
+            WriteToModel通用表("当前文件之只文件名", "数值", value) 'ffmpeg工作者的输出文件名读这一行
             Me.NotifyPropertyChanged(NameOf(V当前文件名))
         End Set
     End Property
@@ -518,6 +519,7 @@ Partial Public Class MainWindow
         End Get
         Set(ByVal value As String)
             WriteToModel通用表(NameOf(V当前文件扩展名), "数值", value)
+            WriteToModel通用表("当前文件之扩展名", "数值", value) '同上，带点，如 .mp4
             Me.NotifyPropertyChanged(NameOf(V当前文件扩展名))
         End Set
     End Property

@@ -131,6 +131,7 @@ Partial Public Class MainWindow
         End Get
         Set(ByVal value As Double)
             WriteToModel通用表("V截取屏TimeSLength", "数值", value)
+            WriteToModel通用表("F_VDP分割定长时间", "数值", CInt(value)) '等长切割的每段秒数
             NotifyPropertyChanged("V截取屏TimeSLength")
         End Set
     End Property

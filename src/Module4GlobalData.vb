@@ -1381,11 +1381,172 @@ Public Module Module4GlobalData
         dr(Cst_设备参数表名) = dtParaSRL.TableName
         dt_sys_Devices.Rows.Add(dr)
 
+        BuildTheFFmpegWorker(dt_sys_Devices, dtCfg)
+
         ' Marks every default row unchanged, so later edits show as Modified until
         ' BackUpSourceData commits them.
         DSSystem.AcceptChanges()
 
 
+    End Sub
+
+    ''' <summary>
+    ''' The ffmpeg worker glbLittleOldBrother2ffmpeg, built like the workers above. An instruction is
+    ''' a "+" list of words. A word puts its 通用名 rows of SystemConfigTable into 转换格式, and is left
+    ''' out unless its 设置否 row holds (a leading "~" negates it; a number holds when not 0). Words
+    ''' are joined with nothing between them, so each carries its own leading space. Words named
+    ''' 输出…文件名 also set the worker's 输出文件全路径. DoTaskSyn and DoInterTaskSyn give back the
+    ''' arguments the window handed over in VTaskCrabEXECodeBuff and VInterTaskCrabEXECodeBuff.
+    ''' </summary>
+    Private Sub BuildTheFFmpegWorker(dt_sys_Devices As DataTable, dtCfg As DataTable)
+        Dim strShowName As String = "负责视频加工的主人翁"
+        Try
+            Dim dtIns As DataTable = BuildEmptyDefaultInstructionTable("Worker4FF_INS")
+            Dim dtDesc As DataTable = BuildEmptyDefaultDescribeTable("Worker4FF_WDS")
+            Dim dtPara As DataTable = ClsExeCMDOne.BuildEmptyDefaultParametersTable("Worker4FF_Parameters")
+            For Each dt As DataTable In {dtIns, dtDesc, dtPara}
+                dt.DefaultView.AllowEdit = True
+                dt.DefaultView.AllowNew = True
+                DSSystem.Tables.Add(dt)
+            Next
+
+            ' 名称, 数值. The flags are the ones ClsExeCMDOne's own constructor sets; the 接收 rows name
+            ' the window's actions in Dictionary4AppNoteBook.
+            Dim para() As String = {
+                Cst_类全名, strClsExeCMDOneTypeName,
+                Cst_DeviceName, glbLittleOldBrother2ffmpeg,
+                Cst_显示名, strShowName,
+                Cst_指令表名, dtIns.TableName,
+                Cst_词汇表名, dtDesc.TableName,
+                Cst_通用表名, dtCfg.TableName,
+                "文件路径", 默认FF执行文件路径,
+                "无窗口", "True", "Shell启动", "False", "有键盘输入", "True",
+                "处理数据输出", "True", "处理错误输出", "True", "处理EXIT输出", "True",
+                Cst_接收DATA, "Act4MasterAcceptedDataMsg",
+                Cst_接收ERROR, "Act4MasterAcceptedErrorMsg",
+                Cst_接收OTHERS, "Act4MasterAcceptedOthersMsg"}
+            For i As Integer = 0 To para.Length - 1 Step 2
+                setTableData(dtPara.TableName, para(i), Cst_column_数值, para(i + 1))
+            Next
+
+            ' 名称, 通用名, 转换格式, 设置否
+            Dim 截区 As String = "V截取屏像素W+V截取屏像素H+V截取屏像素坐标X+V截取屏像素坐标Y"
+            Dim 选区 As String = "V选择框像素W+V选择框像素H+V选择框像素X+V选择框像素Y"
+            Dim 出处 As String = "输出目录+当前文件之只文件名+A_制式输出文件名"
+            Dim wds() As String = {
+                "W_覆盖", "", "-y", "",
+                "W_输入", "V当前文件全路径", " -i ""{0}""", "",
+                "W_起点", "V截取屏TimeSStartPoint", " -ss {0}", "",
+                "W_时段", "V截取屏TimeSStartPoint+V截取屏TimeSLength", " -ss {0} -t {1}", "V截取屏TimeSLength",
+                "W_一帧", "", " -frames:v 1", "",
+                "W_开", "", " """, "",
+                "W_闭", "", """", "",
+                "W_vf", "", " -vf """, "",
+                "W_裁剪", 截区, "crop={0}:{1}:{2}:{3}", "~V截取屏OnFullViewRange",
+                "W_全幅", "", "null", "V截取屏OnFullViewRange",
+                "W_调色板", "", ",split[a][b];[a]palettegen[p];[b][p]paletteuse", "V截取屏GifHighQ",
+                "W_偶数尺寸", "", ",scale=trunc(iw/2)*2:trunc(ih/2)*2,format=yuv420p", "",
+                "W_黑白", "", " -vf hue=s=0", "",
+                "W_增音", "", " -af volume=10dB -c:v copy", "",
+                "W_缩放", "", " -vf scale=480:-2", "",
+                "W_去视频", "", " -vn", "",
+                "W_人声", "", " -af ""highpass=f=200,lowpass=f=3000""", "",
+                "W_原样", "", " -c copy", "",
+                "W_转置0", "", " -vf transpose=0", "",
+                "W_转置1", "", " -vf transpose=1", "",
+                "W_转置2", "", " -vf transpose=2", "",
+                "W_转置3", "", " -vf transpose=3", "",
+                "W_水平翻转", "", " -vf hflip", "",
+                "W_垂直翻转", "", " -vf vflip", "",
+                "W_预览输入", "VInterTaskFilePathBuff", " -ss 1 -i ""{0}""", "",
+                "W_文字水印", "V水印FFFontFilePath+V水印TextLogoText+V水印FFColor4Text+V水印FFFontSize+V水印像素坐标X+V水印像素坐标Y",
+                    "drawtext=fontfile='{0}':text='{1}':fontcolor={2}:fontsize={3}:x={4}:y={5}", "",
+                "W_文字透明", "V水印Opacity", ":alpha={0}", "V水印Opacity",
+                "W_图水印输入", "V水印ImageLogoPath", " -i ""{0}""", "",
+                "W_视频水印输入", "V水印VideoLogoPath", " -i ""{0}""", "",
+                "W_水印缩放", "V水印像素W+V水印像素H", " -filter_complex ""[1:v]scale={0}:{1},format=rgba", "",
+                "W_水印透明", "V水印Opacity", ",colorchannelmixer=aa={0}", "V水印Opacity",
+                "W_水印叠加", "V水印像素坐标X+V水印像素坐标Y", "[wm];[0:v][wm]overlay={0}:{1}[v]"" -map ""[v]"" -map 0:a?", "",
+                "W_去水印", 选区, " -vf delogo=x={2}:y={3}:w={0}:h={1}", "",
+                "W_马赛克", 选区, " -filter_complex ""[0:v]split[a][b];[b]crop={0}:{1}:{2}:{3},scale=iw/10:ih/10,scale={0}:{1}:flags=neighbor[m];[a][m]overlay={2}:{3}""", "",
+                "W_外马赛克", 选区, " -filter_complex ""[0:v]split=3[a][b][c];[b]scale=iw/10:ih/10,scale=iw*10:ih*10:flags=neighbor[m];[c]crop={0}:{1}:{2}:{3}[r];[a][m]overlay[t];[t][r]overlay={2}:{3}""", "",
+                "W_高斯模糊", 选区, " -filter_complex ""[0:v]split[a][b];[b]crop={0}:{1}:{2}:{3},gblur=sigma=20[m];[a][m]overlay={2}:{3}""", "",
+                "W_外高斯模糊", 选区, " -filter_complex ""[0:v]split[a][b];[a]gblur=sigma=20[m];[b]crop={0}:{1}:{2}:{3}[r];[m][r]overlay={2}:{3}""", "",
+                "W_选区裁剪", 选区, " -vf crop={0}:{1}:{2}:{3}", "",
+                "输出文件名_同类", 出处 & "+当前文件之扩展名", "{0}\{1}{2}{3}", "",
+                "输出文件名_JPG", 出处, "{0}\{1}{2}.jpg", "",
+                "输出文件名_帧列", 出处, "{0}\{1}{2}_%06d.jpg", "",
+                "输出文件名_GIF", 出处, "{0}\{1}{2}.gif", "",
+                "输出文件名_MP4", 出处, "{0}\{1}{2}.mp4", "",
+                "输出文件名_MP3", 出处, "{0}\{1}{2}.mp3", "",
+                "输出文件名_预览", "输出目录+VInterTaskFileNameBuff+A_制式输出文件名", "{0}\{1}{2}.jpg", "",
+                "W_任务代码", "VTaskCrabEXECodeBuff", "{0}", "",
+                "W_内部任务代码", "VInterTaskCrabEXECodeBuff", "{0}", ""}
+            For i As Integer = 0 To wds.Length - 1 Step 4
+                Dim dr As DataRow = dtDesc.NewRow
+                dr(Cst_column_名称) = wds(i)
+                dr(Cst_column_通用名) = wds(i + 1)
+                dr(Cst_column_转换格式) = wds(i + 2)
+                dr(Cst_column_设置否) = wds(i + 3)
+                dtDesc.Rows.Add(dr)
+            Next
+
+            ' 名称, 语义表达, 备注. The clipping board's instructions are the Tags of its TbCtrl4Output
+            ' tabs; the flips do what the view shows for each (RadB4Original_Checked).
+            Dim 头 As String = "W_覆盖+W_输入+"
+            Dim 段头 As String = "W_覆盖+W_时段+W_输入+"
+            Dim 截滤 As String = "W_vf+W_裁剪+W_全幅"
+            Dim 同类 As String = "+W_开+输出文件名_同类+W_闭"
+            Dim ins() As String = {
+                glob转换黑白视频, 头 & "W_黑白" & 同类, "黑白视频",
+                glob增加音量10dB, 头 & "W_增音" & 同类, "音量增加10dB",
+                glob生成视频预览图, "W_覆盖+W_预览输入+W_一帧+W_开+输出文件名_预览+W_闭", "视频预览图",
+                "I_Preview4Test", 头 & "W_缩放" & 同类, "缩放副本",
+                "IWaterMark4Text", 头 & "W_vf+W_文字水印+W_文字透明+W_闭" & 同类, "文字水印",
+                "IWaterMark4Image", 头 & "W_图水印输入+W_水印缩放+W_水印透明+W_水印叠加" & 同类, "图片水印",
+                "IWaterMark4Video", 头 & "W_视频水印输入+W_水印缩放+W_水印透明+W_水印叠加" & 同类, "视频水印",
+                "IRSEraseWaterMark", 头 & "W_去水印" & 同类, "去除水印",
+                "IRSPaintMosaic", 头 & "W_马赛克" & 同类, "马赛克",
+                "IRSPaintMosaicOutSide", 头 & "W_外马赛克" & 同类, "框外马赛克",
+                "IRSGaussianBlur", 头 & "W_高斯模糊" & 同类, "高斯模糊",
+                "IRSGaussianBlurOutSide", 头 & "W_外高斯模糊" & 同类, "框外高斯模糊",
+                "IRSTemp", 头 & "W_选区裁剪" & 同类, "截取选区",
+                "IViewFlip2Original", 头 & "W_原样" & 同类, "原样",
+                "IViewFlip2Updown", 头 & "W_转置1" & 同类, "顺时针转90度",
+                "IViewFlip2LeftRight", 头 & "W_转置2" & 同类, "逆时针转90度",
+                "IViewFlip2Turn90", 头 & "W_转置3" & 同类, "顺时针转90度并上下翻转",
+                "IViewFlip2Turn180", 头 & "W_转置0" & 同类, "逆时针转90度并上下翻转",
+                "IViewFlip2Turn270", 头 & "W_水平翻转" & 同类, "左右翻转",
+                "IViewFlip2Turn360", 头 & "W_垂直翻转" & 同类, "上下翻转",
+                "IIMG2IMG", 头 & 截滤 & "+W_闭+W_一帧" & 同类, "图片→图片",
+                "IGIF2GIF", 段头 & 截滤 & "+W_调色板+W_闭+W_开+输出文件名_GIF+W_闭", "动图→动图",
+                "IGIF2Video", 段头 & 截滤 & "+W_偶数尺寸+W_闭+W_开+输出文件名_MP4+W_闭", "动图→视频",
+                "IVideo2IMG", "W_覆盖+W_起点+W_输入+" & 截滤 & "+W_闭+W_一帧+W_开+输出文件名_JPG+W_闭", "视频→图片",
+                "IVideo2Frames", 段头 & 截滤 & "+W_闭+W_开+输出文件名_帧列+W_闭", "视频→帧",
+                "IVideo2Gif", 段头 & 截滤 & "+W_调色板+W_闭+W_开+输出文件名_GIF+W_闭", "视频→动图",
+                "IVideo2Audio", 段头 & "W_去视频+W_开+输出文件名_MP3+W_闭", "视频→音频",
+                "IVideo2Video", 段头 & 截滤 & "+W_闭" & 同类, "视频→视频",
+                "IAudio2Audio", 段头 & "W_开+输出文件名_同类+W_闭", "音频→音频",
+                "IAudio2Voice", 段头 & "W_人声" & 同类, "音频→语音",
+                glob执行同步任务Instruction, "W_任务代码", "执行任务",
+                glob执行内部任务Instruction, "W_内部任务代码", "执行内部任务"}
+            For i As Integer = 0 To ins.Length - 1 Step 3
+                Dim dr As DataRow = dtIns.NewRow
+                dr(Cst_column_名称) = ins(i)
+                dr(Cst_column_语义表达) = ins(i + 1)
+                dr(Cst_column_执行) = DBNull.Value
+                dr(Cst_column_备注) = ins(i + 2)
+                dtIns.Rows.Add(dr)
+            Next
+
+            Dim drDevice As DataRow = dt_sys_Devices.NewRow
+            drDevice(Cst_外设名) = glbLittleOldBrother2ffmpeg
+            drDevice(Cst_显示名) = strShowName
+            drDevice(Cst_设备参数表名) = dtPara.TableName
+            dt_sys_Devices.Rows.Add(drDevice)
+        Catch ex As Exception
+            MsgBox(ex.ToString)
+        End Try
     End Sub
 
 
