@@ -369,8 +369,9 @@ Partial Public Class MainWindow
         RadB4Turn180.Checked,
         RadB4Turn270.Checked,
         RadB4Turn360.Checked
-        ' The values come from V画面翻转类型, not from which button raised the event. Each case sets the
-        ' joint view's X scale, Y scale and rotation.
+        ' Each button's Tag names its Enum4ViewFlipType. Each case sets the joint view's X scale, Y
+        ' scale and rotation.
+        V画面翻转类型 = [Enum].Parse(GetType(Enum4ViewFlipType), CType(sender, RadioButton).Tag)
         Select Case V画面翻转类型
             Case Enum4ViewFlipType.IViewFlip2Original
                 V联合显示屏ViewFlip4ScaleX = 1
