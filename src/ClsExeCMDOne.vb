@@ -1355,6 +1355,10 @@ Public Class ClsExeCMDOne
                     myProcess.Start()
                 Catch ex As Exception
                     RaiseEvent Event_Error2Master(Me, New OneMsgEventArgs(ex.ToString, "", ""))
+                    ' No process: reported as a failed exit, so the task list moves on.
+                    RaiseEvent Event_Others2Master(Me, New OneMsgEventArgs("ExitCode|-1|" & 当前指令, "", ""))
+                    Me.SetMyState(EnumState.Standy)
+                    Return
                 End Try
 
                 Dim lngPid As Integer = myProcess.Id

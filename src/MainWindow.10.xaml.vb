@@ -173,13 +173,15 @@ Partial Public Class MainWindow
                     Case EnumTFileType.TGif, EnumTFileType.TPic
                         '--------------------------------------------------------------------------
                         '应该限定缩略图片生成的时间长度，防止耗时过长。
+                        ' The task may outlive the wait, so it keeps its own copies of the two paths.
+                        Dim strPicPath As String = strPath4ThumbPath, strThumbPath As String = TTT4ThumbPath
                         Dim Dong = System.Threading.Tasks.Task.Run(
                             Sub()
                                 '生成缩略图片文件
                                 Try
-                                    Dim bitmap As New System.Drawing.Bitmap(strPath4ThumbPath)
+                                    Dim bitmap As New System.Drawing.Bitmap(strPicPath)
                                     '用System.Drawing.Image.GetThumbnailImageAbort参数需要弄一个回调函数，比较麻烦，这儿是多线程，弄起来更复杂。
-                                    bitmap.GetThumbnailImage(120, 120, Nothing, IntPtr.Zero).Save(TTT4ThumbPath)
+                                    bitmap.GetThumbnailImage(120, 120, Nothing, IntPtr.Zero).Save(strThumbPath)
 
                                 Catch ee As Exception
                                 End Try

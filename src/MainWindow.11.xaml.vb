@@ -28,6 +28,10 @@ Partial Public Class MainWindow
         MsgBox("注册码正确=" & jieguo.ToString)
     End Sub
 
+    Private Sub btn4SystemSetting_Click(sender As Object, e As RoutedEventArgs) Handles btn4SystemSetting.Click
+        tglBtn4SysConfigBoard.IsChecked = Not tglBtn4SysConfigBoard.IsChecked
+    End Sub
+
     Private Sub tglBtn4SysConfigBoard_Checked(sender As Object, e As RoutedEventArgs) Handles tglBtn4SysConfigBoard.Checked
         Btn4HardwareSerialNumber_Click(Nothing, Nothing)
 

@@ -750,6 +750,7 @@ Partial Public Class MainWindow
         Dictionary4AppNoteBook.Add("Act4FileSelected2UnionScreen", ActFileSelected2UnionScreen)
 
         Dim StrLanCode As String = Me.VApp当前语言
+        Me.VApp当前语言 = "zh-cn" ' the dictionary application.xaml starts with, so a saved en-us loads
         ExchangeLanguagePack(StrLanCode)
 
     End Sub

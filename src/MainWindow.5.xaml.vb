@@ -579,6 +579,7 @@ Partial Public Class MainWindow
                 ' clockwise on screen because Y grows downward.
                 Dim mouseAng As Double = Vector.AngleBetween(startVector, mouseVector)
                 V联合显示屏旋转角度 = StartAng + mouseAng
+                startVector = mouseVector
 
             End If
         Else

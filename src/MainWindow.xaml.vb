@@ -206,7 +206,7 @@ Partial Public Class MainWindow
 
     Private bnlIsForward As Boolean
 
-    Private bnlFlag4StillNotBegin As Boolean
+    Private bnlFlag4StillNotBegin As Boolean = True
 
     Private bnlFlag4OSLowThenWin10 As Boolean
 
@@ -294,7 +294,7 @@ Partial Public Class MainWindow
 
     Private bnlSelectedHaveDone As Boolean
 
-    Private bnlFlag4OnInit As Boolean
+    Private bnlFlag4OnInit As Boolean = True
 
     Private bnlhumbnailOverTime As Boolean
 
@@ -303,7 +303,7 @@ Partial Public Class MainWindow
     ''' padding, Encrypt accepts at most key size / 8 - 11 bytes: 128 - 11 = 117 bytes for a
     ''' 1024-bit key. Longer input throws CryptographicException.
     ''' </summary>
-    Private rsa As System.Security.Cryptography.RSACryptoServiceProvider
+    Private rsa As New System.Security.Cryptography.RSACryptoServiceProvider
 
     ''' <summary>
     ''' Has the Predicate(Of Object) shape that CollectionView.Filter takes, and returning False

@@ -1231,6 +1231,9 @@ Public Module Module4GlobalData
             ' dtCfg.TableName as its 通用表名.
             dtCfg = BuildANewSysCFGTable(系统配置表)
             DSSystem.Tables.Add(dtCfg)
+            ' Rows the window's boards and the workers read before anything sets them.
+            SetTableRows(dtCfg.TableName, "V联合显示屏X缩放", "1", "V联合显示屏Y缩放", "1", "V截取屏TimeSStartPoint", "0",
+                         "V水印FontSize", CStr(glbFontSize4WaterMark), "V水印FFColor4Text", "white")
         Catch ex As Exception
             MsgBox(ex.ToString)
         End Try
@@ -1259,6 +1262,7 @@ Public Module Module4GlobalData
             setTableData(dtPara.TableName, "VCHalfNumberOfFilesInView", Cst_column_数值, "8")
             ' application.xaml starts with the zh-cn dictionary.
             setTableData(dtPara.TableName, "VApp当前语言", Cst_column_数值, "zh-cn")
+            setTableData(dtPara.TableName, "VCUI背景", Cst_column_数值, 默认程序背景色)
             ' Split on | this gives six empty entries.
             setTableData(dtPara.TableName, "V截取屏OutTypeSelected", Cst_column_数值, "|||||")
 
@@ -1321,6 +1325,7 @@ Public Module Module4GlobalData
             setTableData(dtParaCMD.TableName, Cst_指令表名, Cst_column_数值, dtIns.TableName)
             setTableData(dtParaCMD.TableName, Cst_词汇表名, Cst_column_数值, dtDesc.TableName)
             setTableData(dtParaCMD.TableName, Cst_通用表名, Cst_column_数值, dtCfg.TableName)
+            SetTableRows(dtParaCMD.TableName, CMD运行标志)
 
         Catch ex As Exception
             MsgBox(ex.ToString)
@@ -1371,6 +1376,9 @@ Public Module Module4GlobalData
             setTableData(dtParaSRL.TableName, Cst_指令表名, Cst_column_数值, dtIns.TableName)
             setTableData(dtParaSRL.TableName, Cst_词汇表名, Cst_column_数值, dtDesc.TableName)
             setTableData(dtParaSRL.TableName, Cst_通用表名, Cst_column_数值, dtCfg.TableName)
+            ' The port the one-argument constructor sets: COM1, 9600, no parity, 8 data bits, one
+            ' stop bit, no handshake.
+            SetTableRows(dtParaSRL.TableName, "端口号", "COM1", "波特率", "9600", "奇偶校验位", "0", "数据位", "8", "停止位", "1", "握手协议", "0")
 
         Catch ex As Exception
             MsgBox(ex.ToString)
@@ -1388,6 +1396,17 @@ Public Module Module4GlobalData
         DSSystem.AcceptChanges()
 
 
+    End Sub
+
+    ''' <summary>The run flags ClsExeCMDOne's own constructor sets, as 名称, 数值 pairs.</summary>
+    Private ReadOnly CMD运行标志() As String = {"无窗口", "True", "Shell启动", "False", "有键盘输入", "True",
+        "处理数据输出", "True", "处理错误输出", "True", "处理EXIT输出", "True"}
+
+    ''' <summary>Writes 名称, 数值 pairs into a table's rows.</summary>
+    Private Sub SetTableRows(TableName As String, ParamArray NameValue() As String)
+        For i As Integer = 0 To NameValue.Length - 1 Step 2
+            setTableData(TableName, NameValue(i), Cst_column_数值, NameValue(i + 1))
+        Next
     End Sub
 
     ''' <summary>
@@ -1410,8 +1429,7 @@ Public Module Module4GlobalData
                 DSSystem.Tables.Add(dt)
             Next
 
-            ' 名称, 数值. The flags are the ones ClsExeCMDOne's own constructor sets; the 接收 rows name
-            ' the window's actions in Dictionary4AppNoteBook.
+            ' 名称, 数值; the 接收 rows name the window's actions in Dictionary4AppNoteBook.
             Dim para() As String = {
                 Cst_类全名, strClsExeCMDOneTypeName,
                 Cst_DeviceName, glbLittleOldBrother2ffmpeg,
@@ -1420,14 +1438,11 @@ Public Module Module4GlobalData
                 Cst_词汇表名, dtDesc.TableName,
                 Cst_通用表名, dtCfg.TableName,
                 "文件路径", 默认FF执行文件路径,
-                "无窗口", "True", "Shell启动", "False", "有键盘输入", "True",
-                "处理数据输出", "True", "处理错误输出", "True", "处理EXIT输出", "True",
                 Cst_接收DATA, "Act4MasterAcceptedDataMsg",
                 Cst_接收ERROR, "Act4MasterAcceptedErrorMsg",
                 Cst_接收OTHERS, "Act4MasterAcceptedOthersMsg"}
-            For i As Integer = 0 To para.Length - 1 Step 2
-                setTableData(dtPara.TableName, para(i), Cst_column_数值, para(i + 1))
-            Next
+            SetTableRows(dtPara.TableName, para)
+            SetTableRows(dtPara.TableName, CMD运行标志)
 
             ' 名称, 通用名, 转换格式, 设置否
             Dim 截区 As String = "V截取屏像素W+V截取屏像素H+V截取屏像素坐标X+V截取屏像素坐标Y"

@@ -431,6 +431,7 @@ Public Class Wdw4thumbnail
             tmr4ThumbnailCapture.Stop()
             CauseInfoEvent("DONE")
             Me.Close()
+            Exit Sub
         End If
         If 全屏 Then
             Exit Sub
