@@ -726,8 +726,9 @@ Public Class ClsExeCMDOne
         setTableData(Me.参数属性表.TableName, "显示名", "数值", "负责外包的主人翁")
         setTableData(Me.参数属性表.TableName, "指令表名", "数值", strINSTableName)
         setTableData(Me.参数属性表.TableName, "词汇表名", "数值", strWDSTableName)
-        ' Only the name of the shared table is recorded; this constructor does not assign 通用表.
+        ' The shared table is set as the attach constructor sets it, so words that read it expand at once.
         setTableData(Me.参数属性表.TableName, "通用表名", "数值", "SystemConfigTable")
+        通用表 = DSSystem.Tables("SystemConfigTable")
 
         Me.无窗口 = True
         Me.Shell启动 = False
@@ -1355,7 +1356,8 @@ Public Class ClsExeCMDOne
                     myProcess.Start()
                 Catch ex As Exception
                     RaiseEvent Event_Error2Master(Me, New OneMsgEventArgs(ex.ToString, "", ""))
-                    ' No process: reported as a failed exit, so the task list moves on.
+                    ' No process: reported as a failed exit; the window marks the task Failure and starts
+                    ' the next one.
                     RaiseEvent Event_Others2Master(Me, New OneMsgEventArgs("ExitCode|-1|" & 当前指令, "", ""))
                     Me.SetMyState(EnumState.Standy)
                     Return

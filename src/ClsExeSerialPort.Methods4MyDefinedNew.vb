@@ -112,8 +112,9 @@ Partial Public Class ClsExeSerialPort
         setTableData(参数属性表.TableName, "显示名", "数值", "负责通讯的主人翁")
         setTableData(参数属性表.TableName, "指令表名", "数值", str_Instruction_Table_Name)
         setTableData(参数属性表.TableName, "词汇表名", "数值", str_Word_Table_Name)
-        ' Only the name is recorded; dt通用表 is not assigned by this constructor.
+        ' The shared table is set as the attach constructor sets it.
         setTableData(参数属性表.TableName, "通用表名", "数值", "SystemConfigTable")
+        通用表 = DSSystem.Tables("SystemConfigTable")
         端口号 = "COM1"
         波特率 = 9600
         奇偶校验位 = Parity.None

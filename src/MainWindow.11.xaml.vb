@@ -32,6 +32,10 @@ Partial Public Class MainWindow
         tglBtn4SysConfigBoard.IsChecked = Not tglBtn4SysConfigBoard.IsChecked
     End Sub
 
+    Private Sub btn4FileInfoShowBoard_Click(sender As Object, e As RoutedEventArgs) Handles btn4FileInfoShowBoard.Click
+        tglBtn4FileInfo.IsChecked = Not tglBtn4FileInfo.IsChecked
+    End Sub
+
     Private Sub tglBtn4SysConfigBoard_Checked(sender As Object, e As RoutedEventArgs) Handles tglBtn4SysConfigBoard.Checked
         Btn4HardwareSerialNumber_Click(Nothing, Nothing)
 

@@ -848,40 +848,7 @@ Partial Public Class MainWindow
         ' other instruction toggles the button with no effect here.
         If VTaskCrabIsRunningTask Then
             If strProcessInstruction = "DoTaskSyn" Then
-                '需要维护UserConfig.xml中的TaskList
-                Dim Ele4TaskRunningList As XmlElement
-                ' The path must match the element names in the settings file exactly as spelled.
-                ' If the node is absent, SelectSingleNode returns Nothing and the next line
-                ' throws.
-                Ele4TaskRunningList = Module4GlobalData.XmlDoc4UserConfig.DocumentElement.SelectSingleNode("/AppUserConofig/MainWinUI/TaskManagerBar/TaskRunningList")
-                ' With no running task, only a debug line is written. The sound, the output
-                ' forwarding and the next-task dispatch below still run.
-                If Ele4TaskRunningList.ChildNodes.Count = 0 Then
-                    showDebug("当前无在处理的任务")
-                Else
-                    Dim EleTask4RunningItem As XmlElement
-                    EleTask4RunningItem = Ele4TaskRunningList.LastChild
-                    EleTask4RunningItem.SetAttribute("Status", "Done")
-                    EleTask4RunningItem.SetAttribute("Progress", "100")
-                    '.--------------------------------------------------------------------------0 把该任务单元拉入DoneList的顶端
-                    '.--------------------------------------------------------------------------1 判断DoneList 的最大限制
-                    '.--------------------------------------------------------------------------1.1 假若超过最大限制数则删除尾端元素
-                    Dim Ele4TaskDoneList As XmlElement
-                    Ele4TaskDoneList = Module4GlobalData.XmlDoc4UserConfig.DocumentElement.SelectSingleNode("/AppUserConofig/MainWinUI/TaskManagerBar/TaskDoneList")
-                    ' PrependChild moves the node within the same document, so it leaves the
-                    ' running list and becomes the first entry of the done list.
-                    Ele4TaskDoneList.PrependChild(EleTask4RunningItem)
-                    Dim iMax4DoneList As Integer
-                    iMax4DoneList = Ele4TaskDoneList.GetAttribute("MaxTaskNumber")
-                    ' Only one trailing entry is removed, and only when the count is exactly one
-                    ' over MaxTaskNumber. The cap holds as long as each call adds a single item.
-                    If Ele4TaskDoneList.ChildNodes.Count = (iMax4DoneList + 1) Then
-                        Dim Ele4TaskNodeLastChild As XmlElement
-                        Ele4TaskNodeLastChild = Ele4TaskDoneList.LastChild
-                        Ele4TaskDoneList.RemoveChild(Ele4TaskNodeLastChild)
-                    End If
-                End If
-
+                TaskRunningItem2DoneList("Done")
                 InfoSound(New Uri("pack://application:,,,/SoundFiles/CAMERA.WAV"))
                 If (Not VTaskCrabOutputObject Is Nothing) Then
                     TaskCrabSendOuputObject(VTaskCrabOutputObject)
@@ -894,6 +861,54 @@ Partial Public Class MainWindow
     End Sub
     '"Act4MasterAcceptedOthersMsg"
     Private Sub Tbtn4Dealing_Fail_OthersMsg_Checked(sender As Object, e As RoutedEventArgs) Handles Tbtn4Dealing_Fail_OthersMsg.Checked, Tbtn4Dealing_Fail_OthersMsg.Unchecked
+        ' A failed task leaves the running list as the success path does, marked "Failure", and
+        ' the next task starts.
+        If VTaskCrabIsRunningTask Then
+            If strProcessInstruction = "DoTaskSyn" Then
+                TaskRunningItem2DoneList("Failure")
+                InfoSound(New Uri(glbSoundOfFailed))
+                DealWithTheTasksList()
+            End If
+        End If
+    End Sub
+    ''' <summary>
+    ''' Moves the running task to the top of the done list with the given Status ("Done" or
+    ''' "Failure").
+    ''' </summary>
+    Private Sub TaskRunningItem2DoneList(ByVal strStatus As String)
+        '需要维护UserConfig.xml中的TaskList
+        Dim Ele4TaskRunningList As XmlElement
+        ' The path must match the element names in the settings file exactly as spelled.
+        ' If the node is absent, SelectSingleNode returns Nothing and the next line
+        ' throws.
+        Ele4TaskRunningList = Module4GlobalData.XmlDoc4UserConfig.DocumentElement.SelectSingleNode("/AppUserConofig/MainWinUI/TaskManagerBar/TaskRunningList")
+        ' With no running task, only a debug line is written. The caller's sound and next-task
+        ' dispatch still run.
+        If Ele4TaskRunningList.ChildNodes.Count = 0 Then
+            showDebug("当前无在处理的任务")
+        Else
+            Dim EleTask4RunningItem As XmlElement
+            EleTask4RunningItem = Ele4TaskRunningList.LastChild
+            EleTask4RunningItem.SetAttribute("Status", strStatus)
+            If strStatus = "Done" Then EleTask4RunningItem.SetAttribute("Progress", "100")
+            '.--------------------------------------------------------------------------0 把该任务单元拉入DoneList的顶端
+            '.--------------------------------------------------------------------------1 判断DoneList 的最大限制
+            '.--------------------------------------------------------------------------1.1 假若超过最大限制数则删除尾端元素
+            Dim Ele4TaskDoneList As XmlElement
+            Ele4TaskDoneList = Module4GlobalData.XmlDoc4UserConfig.DocumentElement.SelectSingleNode("/AppUserConofig/MainWinUI/TaskManagerBar/TaskDoneList")
+            ' PrependChild moves the node within the same document, so it leaves the
+            ' running list and becomes the first entry of the done list.
+            Ele4TaskDoneList.PrependChild(EleTask4RunningItem)
+            Dim iMax4DoneList As Integer
+            iMax4DoneList = Ele4TaskDoneList.GetAttribute("MaxTaskNumber")
+            ' Only one trailing entry is removed, and only when the count is exactly one
+            ' over MaxTaskNumber. The cap holds as long as each call adds a single item.
+            If Ele4TaskDoneList.ChildNodes.Count = (iMax4DoneList + 1) Then
+                Dim Ele4TaskNodeLastChild As XmlElement
+                Ele4TaskNodeLastChild = Ele4TaskDoneList.LastChild
+                Ele4TaskDoneList.RemoveChild(Ele4TaskNodeLastChild)
+            End If
+        End If
     End Sub
 #End Region
     ''' <summary>

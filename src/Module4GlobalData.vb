@@ -1234,6 +1234,15 @@ Public Module Module4GlobalData
             ' Rows the window's boards and the workers read before anything sets them.
             SetTableRows(dtCfg.TableName, "V联合显示屏X缩放", "1", "V联合显示屏Y缩放", "1", "V截取屏TimeSStartPoint", "0",
                          "V水印FontSize", CStr(glbFontSize4WaterMark), "V水印FFColor4Text", "white")
+            ' The sub screens', camera's and watermark's scales and the boards' opacities start at
+            ' 1 (a missing row reads as 0 and hides or shrinks the element), the sub screens' volume
+            ' at half; the output folder is the one the tools fall back to.
+            SetTableRows(dtCfg.TableName, "V副屏X缩放", "1", "V副屏Y缩放", "1", "V副屏IIX缩放", "1", "V副屏IIY缩放", "1",
+                         "VUSB摄像头X缩放", "1", "VUSB摄像头Y缩放", "1", "V水印X缩放", "1", "V水印Y缩放", "1",
+                         "V副屏Opacity", "1", "VTaskCrabOpacity", "1", "VTaskCrabCFGOpacity", "1", "V水印Opacity", "1",
+                         "VSysConfigBoardOpacity", "1", "VCenterCtrBoardOpacity", "1",
+                         "V副屏Volume", "0.5", "V副屏IIVolume", "0.5", "V副屏IISpeedRatio", "1",
+                         Cst_Parameter_输出目录, 默认保存目录)
         Catch ex As Exception
             MsgBox(ex.ToString)
         End Try
@@ -1255,11 +1264,14 @@ Public Module Module4GlobalData
             setTableData(dtPara.TableName, "VCVideoIsChecked", Cst_column_数值, True)
             setTableData(dtPara.TableName, "VCAudioIsChecked", Cst_column_数值, True)
             setTableData(dtPara.TableName, "VCDocIsChecked", Cst_column_数值, True)
+            setTableData(dtPara.TableName, "VCOthersIsChecked", Cst_column_数值, True)
             setTableData(dtPara.TableName, "VCFolderIsChecked", Cst_column_数值, True)
             setTableData(dtPara.TableName, "VCFileListBoxIsChecked", Cst_column_数值, True)
             setTableData(dtPara.TableName, "VCImageShowMode", Cst_column_数值, "1")
             setTableData(dtPara.TableName, "VCSeconds4AutoFileFlip", Cst_column_数值, "1")
             setTableData(dtPara.TableName, "VCHalfNumberOfFilesInView", Cst_column_数值, "8")
+            ' Twice the Tag (4) of the item CombBox4FileInShowNumber starts on (SelectedIndex 2).
+            setTableData(dtPara.TableName, "VCFileNumber4View", Cst_column_数值, "8")
             ' application.xaml starts with the zh-cn dictionary.
             setTableData(dtPara.TableName, "VApp当前语言", Cst_column_数值, "zh-cn")
             setTableData(dtPara.TableName, "VCUI背景", Cst_column_数值, 默认程序背景色)
@@ -1529,8 +1541,8 @@ Public Module Module4GlobalData
                 "IViewFlip2Original", 头 & "W_原样" & 同类, "原样",
                 "IViewFlip2Updown", 头 & "W_转置1" & 同类, "顺时针转90度",
                 "IViewFlip2LeftRight", 头 & "W_转置2" & 同类, "逆时针转90度",
-                "IViewFlip2Turn90", 头 & "W_转置3" & 同类, "顺时针转90度并上下翻转",
-                "IViewFlip2Turn180", 头 & "W_转置0" & 同类, "逆时针转90度并上下翻转",
+                "IViewFlip2Turn90", 头 & "W_转置0" & 同类, "逆时针转90度并上下翻转",
+                "IViewFlip2Turn180", 头 & "W_转置3" & 同类, "顺时针转90度并上下翻转",
                 "IViewFlip2Turn270", 头 & "W_水平翻转" & 同类, "左右翻转",
                 "IViewFlip2Turn360", 头 & "W_垂直翻转" & 同类, "上下翻转",
                 "IIMG2IMG", 头 & 截滤 & "+W_闭+W_一帧" & 同类, "图片→图片",
