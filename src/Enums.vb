@@ -35,8 +35,8 @@ Public Enum EnumTDisplayScreenIndex
     TDF4Txt = 2
     TOthers = 4
     TMultiPics = 5
-    TGifFrame = 6
-    TMultiFileShow = 7
+    TMultiFileShow = 6
+    TGifFrame = 7
 End Enum
 
 ''' <summary>The watermark task's instruction; 0 is the text watermark.</summary>

@@ -411,6 +411,9 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub CombBox4FileInShowNumber_TextChanged(sender As Object, e As EventArgs)
+        If bnlFlag4StillNotBegin Then Exit Sub
+        ' The chosen item's Tag is half the number of files the multi-file view shows.
+        Me.VCFileNumber4View = 2 * CInt(CType(Me.CombBox4FileInShowNumber.SelectedItem, ComboBoxItem).Tag)
         ListBox4FoldFiles_CurrentChanged(Nothing, Nothing)
     End Sub
 

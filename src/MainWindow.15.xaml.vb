@@ -202,17 +202,18 @@ Partial Public Class MainWindow
                 Dim ThumbnailNow As clsFileThumbnailInfo
                 Dim FileNow As New clsOneOnShow
 
-                ' Walks forward from the current file to the next picture, skipping other types.
+                ' Walks the filtered view forward from the current file to the next picture, skipping
+                ' other types.
                 ' Running off the end leaves the whole Case through Exit Select. Later panels then
                 ' keep their previous sources, and neither the last index nor the control tab is
                 ' updated.
                 Do
                     indexItemPosition = indexItemPosition + 1
-                    If indexItemPosition > FileThumbnailList4Display.Count - 1 Then
+                    If indexItemPosition > FilesListView4OP.Count - 1 Then
                         Exit Select
 
                     End If
-                    ThumbnailNow = FileThumbnailList4Display.Item(indexItemPosition)
+                    ThumbnailNow = FilesListView4OP.GetItemAt(indexItemPosition)
                 Loop Until ThumbnailNow.FEnumFileType = EnumTFileType.TPic
 
 
@@ -238,11 +239,11 @@ Partial Public Class MainWindow
                 If VCImageShowMode > 2 Then
                     Do
                         indexItemPosition = indexItemPosition + 1
-                        If indexItemPosition > FileThumbnailList4Display.Count - 1 Then
+                        If indexItemPosition > FilesListView4OP.Count - 1 Then
                             Exit Select
 
                         End If
-                        ThumbnailNow = FileThumbnailList4Display.Item(indexItemPosition)
+                        ThumbnailNow = FilesListView4OP.GetItemAt(indexItemPosition)
                     Loop Until ThumbnailNow.FEnumFileType = EnumTFileType.TPic
 
                     FileNow = analyzeOneFile(ThumbnailNow.strOriginFilePath, ThumbnailNow.FEnumFileType)
@@ -267,11 +268,11 @@ Partial Public Class MainWindow
                 If VCImageShowMode > 3 Then
                     Do
                         indexItemPosition = indexItemPosition + 1
-                        If indexItemPosition > FileThumbnailList4Display.Count - 1 Then
+                        If indexItemPosition > FilesListView4OP.Count - 1 Then
                             Exit Select
 
                         End If
-                        ThumbnailNow = FileThumbnailList4Display.Item(indexItemPosition)
+                        ThumbnailNow = FilesListView4OP.GetItemAt(indexItemPosition)
                     Loop Until ThumbnailNow.FEnumFileType = EnumTFileType.TPic
 
                     FileNow = analyzeOneFile(ThumbnailNow.strOriginFilePath, ThumbnailNow.FEnumFileType)
@@ -363,11 +364,11 @@ Partial Public Class MainWindow
                 Temp4FileViewModeItemIndex = FilesListView4OP.CurrentPosition
                 ' Takes at most VCFileNumber4View items from CurrentPosition. For example,
                 ' position 10 with 20 per view adds items 10 to 29 when the view is long enough.
-                ' The loop also stops once the index reaches Count - 1.
+                ' The loop also stops after the view's last item.
                 Temp4FileViewModeItemsNumber = Temp4FileViewModeItemIndex + VCFileNumber4View
 
                 Do
-                    If Temp4FileViewModeItemIndex >= FilesListView4OP.Count - 1 Then
+                    If Temp4FileViewModeItemIndex > FilesListView4OP.Count - 1 Then
                         Exit Do
 
 

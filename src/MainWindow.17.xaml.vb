@@ -368,7 +368,11 @@ Partial Public Class MainWindow
         RadB4Turn90.Checked,
         RadB4Turn180.Checked,
         RadB4Turn270.Checked,
-        RadB4Turn360.Checked
+        RadB4Turn360.Checked,
+        RadB4GifOriginal.Checked, RadB4GifUpdown.Checked, RadB4GifLeftright.Checked, RadB4GifTurn90.Checked,
+        RadB4GifTurn180.Checked, RadB4GifTurn270.Checked, RadB4GifTurn360.Checked,
+        RadB4ImgOriginal.Checked, RadB4ImgUpdown.Checked, RadB4ImgLeftright.Checked, RadB4ImgTurn90.Checked,
+        RadB4ImgTurn180.Checked, RadB4ImgTurn270.Checked, RadB4ImgTurn360.Checked
         ' Each button's Tag names its Enum4ViewFlipType. Each case sets the joint view's X scale, Y
         ' scale and rotation.
         V画面翻转类型 = [Enum].Parse(GetType(Enum4ViewFlipType), CType(sender, RadioButton).Tag)
