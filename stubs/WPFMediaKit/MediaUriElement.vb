@@ -47,6 +47,30 @@ Namespace WPFMediaKit.DirectShow.Controls
             End Set
         End Property
 
+        Public Shared ReadOnly VolumeProperty As DependencyProperty = DependencyProperty.Register("Volume", GetType(Double),
+            GetType(MediaUriElement), New PropertyMetadata(0.5, Sub(d, e) DirectCast(d, MediaUriElement).mMedia.Volume = CDbl(e.NewValue)))
+
+        Public Property Volume As Double
+            Get
+                Return CDbl(GetValue(VolumeProperty))
+            End Get
+            Set(value As Double)
+                SetValue(VolumeProperty, value)
+            End Set
+        End Property
+
+        Public Shared ReadOnly SpeedRatioProperty As DependencyProperty = DependencyProperty.Register("SpeedRatio", GetType(Double),
+            GetType(MediaUriElement), New PropertyMetadata(1.0, Sub(d, e) DirectCast(d, MediaUriElement).mMedia.SpeedRatio = CDbl(e.NewValue)))
+
+        Public Property SpeedRatio As Double
+            Get
+                Return CDbl(GetValue(SpeedRatioProperty))
+            End Get
+            Set(value As Double)
+                SetValue(SpeedRatioProperty, value)
+            End Set
+        End Property
+
         Public ReadOnly Property MediaUriPlayer As MediaSeekingPlayer
             Get
                 Return mPlayer
