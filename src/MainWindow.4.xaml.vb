@@ -890,7 +890,7 @@ Partial Public Class MainWindow
             Dim EleTask4RunningItem As XmlElement
             EleTask4RunningItem = Ele4TaskRunningList.LastChild
             EleTask4RunningItem.SetAttribute("Status", strStatus)
-            If strStatus = "Done" Then EleTask4RunningItem.SetAttribute("Progress", "100")
+            EleTask4RunningItem.SetAttribute("Progress", "100")
             '.--------------------------------------------------------------------------0 把该任务单元拉入DoneList的顶端
             '.--------------------------------------------------------------------------1 判断DoneList 的最大限制
             '.--------------------------------------------------------------------------1.1 假若超过最大限制数则删除尾端元素
