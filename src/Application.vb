@@ -39,7 +39,14 @@ Class Application
         End If
 
         ' Kept in a field so the name stays registered while the app runs. It is disposed on exit.
-        MyAppMutex = New Mutex(True, GlobalMutexName)
+        Dim blnCreatedNew As Boolean = False
+        MyAppMutex = New Mutex(True, GlobalMutexName, blnCreatedNew)
+        If Not blnCreatedNew Then
+            MsgBox("程序已经运行！")
+            bnlIsInterrupted = True
+            Application.Current.Shutdown()
+            Return
+        End If
         bnlIsInterrupted = False
     End Sub
 
