@@ -228,12 +228,15 @@ Public Class Class4X_OneCancer
     ''' <remarks>实际代码还是把所有异常写入一个字符串，字符之间用竖杠"|"分开</remarks>
     Public Sub RemoveOneException(TheException As String) Implements IOneCancer.RemoveOneException
         Dim S = CStr(ReadFromModel("异常", "数值"))
-        Dim strString2Remove = "|" & TheException
-        If S.Contains(strString2Remove) = True Then
-            ' Replace drops every copy of the code at once, so a code added twice is cleared by
+        Dim strString2Remove = "|" & TheException & "|"
+        Dim R = S & "|"
+        If R.Contains(strString2Remove) = True Then
+            ' Replace drops every copy of the code, so a code added twice is cleared by
             ' one call. Nothing is written when the code is absent.
-            Dim R = S.Replace(strString2Remove, "")
-            WriteToModel("异常", "数值", R)
+            Do While R.Contains(strString2Remove)
+                R = R.Replace(strString2Remove, "|")
+            Loop
+            WriteToModel("异常", "数值", R.Substring(0, R.Length - 1))
         End If
 
     End Sub
@@ -471,7 +474,11 @@ Public Class Class4X_OneCancer
     Public Property 通用表 As DataTable Implements IOneCancer.通用表
         Set(value As DataTable)
             dt通用表 = value
-            WriteToModel("通用表名", "数值", value.TableName)
+            If value Is Nothing Then
+                WriteToModel("通用表名", "数值", Nothing)
+            Else
+                WriteToModel("通用表名", "数值", value.TableName)
+            End If
         End Set
         Get
             Return dt通用表
