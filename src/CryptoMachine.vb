@@ -362,7 +362,7 @@ Class CryptoMachine
             Return Convert.ToBase64String(ms.GetBuffer, 0, Convert.ToInt32(ms.Length))
 
         Catch
-            Return SourceStr
+            Return ""
         End Try
     End Function
 
@@ -500,6 +500,7 @@ Class CryptoMachine
 
         Dim bytearrayinput(fsInput.Length - 1) As Byte
         fsInput.Read(bytearrayinput, 0, bytearrayinput.Length)
+        fsInput.Close()
         cryptostream.Write(bytearrayinput, 0, bytearrayinput.Length)
 
         cryptostream.Close()
@@ -523,13 +524,14 @@ Class CryptoMachine
         Dim cryptostreamDecr As CryptoStream = New CryptoStream(fsread, desdencrypt, CryptoStreamMode.Read)
         'Print the contents of the decrypted file.
         '打印解密数据
-        Dim fsDecrypted As StreamWriter = New StreamWriter(sOutputFilename)
+        Dim fsDecrypted As FileStream = New FileStream(sOutputFilename, FileMode.Create, FileAccess.Write)
 
         ' Read and decrypt data.
         ' 读取并解密数据.
-        fsDecrypted.Write(New StreamReader(cryptostreamDecr).ReadToEnd)
+        cryptostreamDecr.CopyTo(fsDecrypted)
         fsDecrypted.Flush()
         fsDecrypted.Close()
+        cryptostreamDecr.Close()
     End Sub
 
 
