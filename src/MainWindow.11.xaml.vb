@@ -160,6 +160,7 @@ Partial Public Class MainWindow
         fileDlg.DefaultExt = "pak"
         fileDlg.FilterIndex = 1
         fileDlg.RestoreDirectory = True
+        If DataGrid4DeviceTable.SelectedItem Is Nothing Then Exit Sub
         Dim DeviceName As String = DataGrid4DeviceTable.SelectedItem("名称")
         Dim fileLable As System.Windows.Forms.DialogResult = fileDlg.ShowDialog
         If fileLable = System.Windows.Forms.DialogResult.OK Then
@@ -171,6 +172,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub Btn4PacketOutport_Click(sender As Object, e As RoutedEventArgs) Handles Btn4PacketOutport.Click
+        If DataGrid4DeviceTable.SelectedItem Is Nothing Then Exit Sub
         Dim DeviceName As String = DataGrid4DeviceTable.SelectedItem("名称")
         Dim OutPortDir = 系统所在文件夹 & "\" & DeviceName & ".pak"
         Dim CollectedCancer As IOneCancer = globAllCancers(DeviceName)
