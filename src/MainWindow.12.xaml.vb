@@ -222,8 +222,8 @@ Partial Public Class MainWindow
     Private Sub ME4UDAVPlayNow_SizeChanged(sender As Object, e As SizeChangedEventArgs) Handles ME4UDAVPlayNow.SizeChanged
         If TheFileNowFE IsNot Nothing Then
             If V截取屏Status Then
-                ' Skipped only when width and height are both zero.
-                If TheFileNowFE.ActualWidth = 0 And TheFileNowFE.ActualHeight = 0 Then
+                ' Skipped when width or height is zero.
+                If TheFileNowFE.ActualWidth = 0 Or TheFileNowFE.ActualHeight = 0 Then
                 Else '截取屏---这里面有一些计算特性
                     Dim myBufferScreenPointW As Point = Grid4ClippingScreenBoard.TranslatePoint(New Point(0, 0), Me)
                     Dim myBufferFEPointW As Point = TheFileNowFE.TranslatePoint(New Point(0, 0), Me)
@@ -246,7 +246,7 @@ Partial Public Class MainWindow
             End If
 
             If V水印IsVisibility Then
-                If TheFileNowFE.ActualWidth = 0 And TheFileNowFE.ActualHeight = 0 Then
+                If TheFileNowFE.ActualWidth = 0 Or TheFileNowFE.ActualHeight = 0 Then
                 Else
                     '水印
                     Dim p2W4Me As Point = HCC4WaterMarkBoard.TranslatePoint(New Point(0, 0), Me)
@@ -269,7 +269,7 @@ Partial Public Class MainWindow
             End If
 
             If V选择框IsVisibility Then
-                If TheFileNowFE.ActualWidth = 0 And TheFileNowFE.ActualHeight = 0 Then
+                If TheFileNowFE.ActualWidth = 0 Or TheFileNowFE.ActualHeight = 0 Then
                 Else
                     Dim p2C4Me As Point = Grid4RegionSelected.TranslatePoint(New Point(0, 0), Me)
                     Dim pFEl As Point = TheFileNowFE.TranslatePoint(New Point(0, 0), Me)
@@ -293,8 +293,9 @@ Partial Public Class MainWindow
 
     '改变图片大小时更新值
     Private Sub Img4UV_SingleImage_SizeChanged(sender As Object, e As SizeChangedEventArgs) Handles Img4UV_SingleImage.SizeChanged
-        ' This handler has no Nothing or NaN check, so it relies on TheFileNow and
+        ' This handler has no NaN check, and it relies on TheFileNow and
         ' TheFileNowFE being set before the image is resized.
+        If TheFileNowFE IsNot Nothing AndAlso (TheFileNowFE.ActualWidth = 0 Or TheFileNowFE.ActualHeight = 0) Then Return
         If V截取屏Status Then
             bnlSCDirtyFlag4code = True
             PixBuffer4W = TheFileNow.pixelW / (TheFileNowFE.ActualWidth * V联合显示屏X缩放) '比例
