@@ -37,9 +37,9 @@ Partial Public Class MainWindow
         Dim TheReturn As String = Nothing
         Dim xmleTheNode As XmlElement = CType(XmlDoc4UserConfig.DocumentElement.SelectSingleNode(strNodeXPath), XmlElement)
         Try
-            ' RemoveChild only removes direct children of the document element. A deeper node or
-            ' an XPath with no match throws, and the method returns False.
-            XmlDoc4UserConfig.DocumentElement.RemoveChild(xmleTheNode)
+            ' The node is removed from its own parent, at any depth. An XPath with no match
+            ' throws, and the method returns False.
+            xmleTheNode.ParentNode.RemoveChild(xmleTheNode)
             TheReturn = 1
         Catch ex As Exception
             TheReturn = 0
@@ -197,11 +197,7 @@ Partial Public Class MainWindow
 
     End Sub
     Private Sub Btn4StopProcessingTask_Click(sender As Object, e As RoutedEventArgs) Handles Btn4StopProcessingTask.Click
-        Dim strArgument = "CondensedTimeSpaceTX"
-        Dim strTargetName = "Device_5kh1edgq"
-        Dim strOperation = "IVideo2BlackWhite"
-        Dim args As New OneMsgEventArgs(strOperation, strTargetName, strArgument)
-        RaiseEvent Event_Order2Slaver(Nothing, args)
+        InterruptTheRunningTask()
         Dim url4MediaFile1 As Uri = New Uri("pack://application:,,,/SoundFiles/LASER.WAV")
         ' SoundPlayer.Play is asynchronous, so the click returns while the sound is playing.
         AppPublicHorn.Stream = Application.GetResourceStream(url4MediaFile1).Stream
@@ -498,6 +494,7 @@ Partial Public Class MainWindow
 
     Private Sub CMDEXECode4StopClick(sender As Object, e As ExecutedRoutedEventArgs)
         Dim xmleTaskItemTemp As XmlElement = TryCast(TryCast(e.Parameter, ListBoxItem).Content, XmlElement)
+        Dim bnlWasRunning As Boolean = xmleTaskItemTemp.GetAttribute("Status") = "Running"
 
         Dim strExeCrabName As String = xmleTaskItemTemp.GetAttribute("ExeCrab")
         Dim objeExeCrab As IOneCancer = OneCancer(strExeCrabName)
@@ -507,6 +504,11 @@ Partial Public Class MainWindow
         xmleTaskItemTemp.SetAttribute("Status", "Waiting")
         xmleTaskItemTemp.SetAttribute("Progress", "0")
         xmleTasksList.AppendChild(xmleTaskItemTemp)
+        If bnlWasRunning Then
+            VTaskItemsNumber2Do += 1
+            VTaskItemsNumber2Doing -= 1
+            If VTaskItemsNumber2Doing < 0 Then VTaskItemsNumber2Doing = 0
+        End If
 
     End Sub
     Private Sub CMDEXECode4OpenClick(sender As Object, e As ExecutedRoutedEventArgs)
