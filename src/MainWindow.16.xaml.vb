@@ -101,15 +101,15 @@ Partial Public Class MainWindow
             Dim lngCnt As Integer = 0
             Dim objDir As New DirectoryInfo(strImagesDir)
             Dim lstFileInfo As Object = Nothing
-            lstFileInfo = objDir.GetFiles("*.*", SearchOption.TopDirectoryOnly).Where(Function(FileT) FileT.Extension = ".jpg" Or FileT.Extension = ".jpeg" Or FileT.Extension = ".bmp" Or FileT.Extension = ".ico" Or FileT.Extension = ".gif" Or FileT.Extension = ".png" Or FileT.Extension = ".tif").ToList()
-            lngCnt = objDir.GetFiles("*.*", SearchOption.TopDirectoryOnly).Where(Function(FileT) FileT.Extension = ".jpg" Or FileT.Extension = ".jpeg" Or FileT.Extension = ".bmp" Or FileT.Extension = ".ico" Or FileT.Extension = ".gif" Or FileT.Extension = ".png" Or FileT.Extension = ".tif").Count() - 1
+            lstFileInfo = objDir.GetFiles("*.*", SearchOption.TopDirectoryOnly).Where(Function(FileT) FileT.Extension.ToLower = ".jpg" Or FileT.Extension.ToLower = ".jpeg" Or FileT.Extension.ToLower = ".bmp" Or FileT.Extension.ToLower = ".ico" Or FileT.Extension.ToLower = ".gif" Or FileT.Extension.ToLower = ".png" Or FileT.Extension.ToLower = ".tif").ToList()
+            lngCnt = objDir.GetFiles("*.*", SearchOption.TopDirectoryOnly).Where(Function(FileT) FileT.Extension.ToLower = ".jpg" Or FileT.Extension.ToLower = ".jpeg" Or FileT.Extension.ToLower = ".bmp" Or FileT.Extension.ToLower = ".ico" Or FileT.Extension.ToLower = ".gif" Or FileT.Extension.ToLower = ".png" Or FileT.Extension.ToLower = ".tif").Count() - 1
 
             ReDim objImageLRLBILRI(lngCnt)
 
             For intIdx As Integer = 0 To lngCnt
 
                 Dim objImageDecoder As BitmapDecoder
-                objImageDecoder = BitmapDecoder.Create(File.OpenRead(lstFileInfo(intIdx).FullName), BitmapCreateOptions.PreservePixelFormat, BitmapCacheOption.Default)
+                objImageDecoder = BitmapDecoder.Create(New Uri(lstFileInfo(intIdx).FullName), BitmapCreateOptions.PreservePixelFormat, BitmapCacheOption.OnLoad)
 
                 Dim lngAimH As Integer = 360
                 Dim lngAimW As Integer
@@ -169,20 +169,22 @@ Partial Public Class MainWindow
                 strfilepath = dlg.FileName  '获取文件路径(包括文件名,本示例是Image)
 
                 For intFrameIdx As Integer = 0 To ListBox4GifFlames.Items.Count - 1
-                    ' The frame index goes in front of the last four characters. "frame.jpg" gives
-                    ' frame0.jpg, frame1.jpg and so on. AddExtension is off, so the typed name is
-                    ' used as it stands.
-                    Dim newPath As String = strfilepath.Insert(strfilepath.Length - 4, intFrameIdx)
+                    ' The frame index goes in front of the extension. "frame.jpg" gives
+                    ' frame0.jpg, frame1.jpg and so on. AddExtension is off, so a name typed
+                    ' without an extension takes the one of the chosen filter.
+                    Dim strExt As String = Path.GetExtension(strfilepath)
+                    If strExt = "" Then strExt = dlg.Filter.Split("|"c)(dlg.FilterIndex * 2 - 1).TrimStart("*"c)
+                    Dim newPath As String = Path.Combine(Path.GetDirectoryName(strfilepath), Path.GetFileNameWithoutExtension(strfilepath) & CStr(intFrameIdx) & strExt)
 
-                    Dim fs As FileStream = New FileStream(newPath, FileMode.Create)
-                    ' The filter's position in the Filter list is passed as the format. The order
-                    ' of the Filter entries has to line up with enumImageFormat's values.
-                    GenerateImage(TempList4gifframe(intFrameIdx), dlg.FilterIndex, fs)
-                    fs.Close()
+                    Using fs As FileStream = New FileStream(newPath, FileMode.Create)
+                        ' The filter's position in the Filter list is passed as the format. The order
+                        ' of the Filter entries has to line up with enumImageFormat's values.
+                        GenerateImage(TempList4gifframe(intFrameIdx), dlg.FilterIndex, fs)
+                    End Using
 
                 Next
             Catch ex As Exception
-
+                MsgBox("保存失败：" & ex.Message)
 
             End Try
         End If
@@ -201,6 +203,11 @@ Partial Public Class MainWindow
         dlg.AddExtension = True
 
         Dim strfilepath As String = ""
+
+        If TempList4gifframe Is Nothing OrElse TempList4gifframe.Count = 0 Then
+            MsgBox("当前没有可合成的帧！")
+            Return
+        End If
 
         If dlg.ShowDialog() = True Then
             Dim binaryStream As New IO.MemoryStream
@@ -270,13 +277,13 @@ Partial Public Class MainWindow
             Dim strfilepath As String
             Try
                 strfilepath = dlg.FileName  '获取文件路径(包括文件名,本示例是Image)
-                Dim fs As FileStream = New FileStream(strfilepath, FileMode.Create)
-                ' As in the save-all case, FilterIndex is read as an enumImageFormat value.
-                GenerateImage(TempList4gifframe(intListImgIndex), dlg.FilterIndex, fs)
-                fs.Close()
+                Using fs As FileStream = New FileStream(strfilepath, FileMode.Create)
+                    ' As in the save-all case, FilterIndex is read as an enumImageFormat value.
+                    GenerateImage(TempList4gifframe(intListImgIndex), dlg.FilterIndex, fs)
+                End Using
 
             Catch ex As Exception
-
+                MsgBox("保存失败：" & ex.Message)
 
             End Try
         End If
@@ -523,6 +530,7 @@ Partial Public Class MainWindow
                 ME4AVPlayNow.Position = TimeSpan.FromSeconds(tickAdd)
 
             End If
+            bnlFlag4AVTick = False
 
 
         End If
