@@ -11,6 +11,7 @@ Imports System.Windows.Controls.Primitives
 Imports System.Windows.Media.Animation
 Imports System.Windows.Controls
 Imports System.Windows.Input
+Imports System.Linq
 
 Partial Public Class MainWindow
     Inherits Window
@@ -224,7 +225,7 @@ Partial Public Class MainWindow
 
         Application.Current.Resources.MergedDictionaries.Add(ResourceBuffer)
         BufferCount = Application.Current.Resources.MergedDictionaries.Count
-        Application.Current.Resources.MergedDictionaries.RemoveAt(BufferCount)
+        Application.Current.Resources.MergedDictionaries.RemoveAt(BufferCount - 1)
 
     End Sub
 
@@ -263,13 +264,14 @@ Partial Public Class MainWindow
 
         If 截取长度undt <> V截取屏TimeSLength Then
             ' A gap under 0.3 s still counts as the full length. For example, 10.0 against 9.8 is
-            ' full. When the two values are equal, neither branch runs and the flag keeps its
-            ' earlier value.
+            ' full. When the two values are equal, the flag is set to full as well.
             If Math.Abs(截取长度undt - V截取屏TimeSLength) < 0.3 Then '由于符点数运算会有精度问题。可以使用abs(a-b) < c 来判断（c为认为允许误差范围精度）
                 V截取屏OnFullTimeLength = True
             Else
                 V截取屏OnFullTimeLength = False
             End If
+        Else
+            V截取屏OnFullTimeLength = True
         End If
 
         ' A source that is less than one pixel wider and taller than the selection counts as the
@@ -546,14 +548,16 @@ Partial Public Class MainWindow
         Dim charBuffer As Char
         Dim dView As DataView = DataGrid4Instruction.ItemsSource '处于同一个表，可以用同一个视图。
         charBuffer = dView.Table.Columns.Item("语义表达").ExtendedProperties("词汇分隔符")
-        ' A VB array declared with Count has Count+1 slots, so a BandIndex equal to Count still
-        ' fits. Slots that no band fills stay Nothing and are dropped below. For example, bands 0
-        ' and 2 left after deleting band 1 give [w0, Nothing, w2], which joins to "w0<sep>w2".
+        ' The words are taken in BandIndex order, equal values keeping their tray order, and the
+        ' bands are renumbered 0, 1, 2, … so each word has its own slot. Slots that no band fills
+        ' stay Nothing and are dropped below. For example, bands 0 and 2 left after deleting band 1
+        ' become 0 and 1, which joins to "w0<sep>w2".
+        Dim TBOrdered As List(Of ToolBar) = TBTray4InstructionBuilding.ToolBars.OrderBy(Function(tb) tb.BandIndex).ToList()
         Dim TBBuffers(TBTray4InstructionBuilding.ToolBars.Count) As String
         '按顺序重新组装语义表达式
-        For idx = 0 To TBTray4InstructionBuilding.ToolBars.Count - 1
-            Dim strByValue As Integer = TBTray4InstructionBuilding.ToolBars(idx).BandIndex
-            TBBuffers(strByValue) = TBTray4InstructionBuilding.ToolBars(idx).Header
+        For idx = 0 To TBOrdered.Count - 1
+            TBOrdered(idx).BandIndex = idx
+            TBBuffers(idx) = TBOrdered(idx).Header
         Next
         Dim TBBuffers2(TBTray4InstructionBuilding.ToolBars.Count - 1) As String '按理说长度和上面一样，只是要去除未使用的空值。
         Dim dIdx = 0
