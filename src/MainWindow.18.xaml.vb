@@ -195,12 +195,16 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub btnSelectFileAsBackground()
-        Dim f4UI背景文件 As String = Me.TheFileNow.strOriginFilePath
+        Try
+            Dim f4UI背景文件 As String = Me.TheFileNow.strOriginFilePath
 
-        Me.Grid4MainSpace.Background = New ImageBrush(New BitmapImage(New Uri(f4UI背景文件)))
-        ' VCUI背景 is assigned only after the brush is built, so a file that fails to load leaves
-        ' the stored value unchanged.
-        VCUI背景 = f4UI背景文件
+            Me.Grid4MainSpace.Background = New ImageBrush(New BitmapImage(New Uri(f4UI背景文件)))
+            ' VCUI背景 is assigned only after the brush is built. A file that fails to load falls
+            ' back to the default colour, as at start.
+            VCUI背景 = f4UI背景文件
+        Catch ex As Exception
+            btnRevealBackground()
+        End Try
 
     End Sub
 
