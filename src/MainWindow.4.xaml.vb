@@ -1030,7 +1030,7 @@ Partial Public Class MainWindow
         End If
         If (NewScale > ScaleXMin) And (NewScale < ScaleXMax) Then
             VAV显示屏Y缩放 = NewScale
-            adrDisplayAreaAdorner4Image.InvalidateVisual()
+            adrDisplayAreaAdorner4Video.InvalidateVisual()
         End If
     End Sub
     ''' <summary>
