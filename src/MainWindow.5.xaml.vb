@@ -225,7 +225,7 @@ Partial Public Class MainWindow
     Private Sub WebTxtFileViewer_MouseMove(sender As Object, e As MouseEventArgs) Handles WebTxtFileViewer.MouseMove
         Dim ctl4ar As FrameworkElement = sender
         Dim pntNew As Point = e.GetPosition(ctl4ar)
-        If ((e.LeftButton = MouseButtonState.Pressed) And (bnlOnDragDroping4M = True)) Then
+        If ((e.RightButton = MouseButtonState.Pressed) And (bnlOnDragDroping4M = True)) Then
             If bnlDrog4JustMove Then
                 '代码只设置了屏幕显示，不影响截屏图片的大小
                 VTXT显示屏坐标X += pntNew.X - pntPreviousLocation4M.X
@@ -707,7 +707,9 @@ Partial Public Class MainWindow
                 If globtyface IsNot Nothing Then
 
                     ' 获取中文字体名
-                    strCnFontFamilyName = globtyface.Win32FamilyNames(System.Globalization.CultureInfo.CurrentCulture)
+                    If Not globtyface.Win32FamilyNames.TryGetValue(System.Globalization.CultureInfo.CurrentCulture, strCnFontFamilyName) Then
+                        strCnFontFamilyName = globtyface.Win32FamilyNames(New System.Globalization.CultureInfo("en-us"))
+                    End If
                     ' 比较字体名。  
                     If globtyface.Win32FamilyNames(New System.Globalization.CultureInfo("en-us")) = strFontFamilyName Or strCnFontFamilyName = strFontFamilyName Then
                         strFullFontPath = fileUserFont.FullName
