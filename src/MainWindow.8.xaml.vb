@@ -641,15 +641,14 @@ Partial Public Class MainWindow
             xeTaskDongList.PrependChild(TaskNow)
 
             Dim intAllowedTaskCount As Integer = CInt(xeTaskDongList.GetAttribute("MaxTaskNumber"))
-            Dim TaskDoneNumber As Integer = xeTaskDongList.ChildNodes.Count
-            ' Trims only when the done list is exactly one over MaxTaskNumber, dropping the last
-            ' child, the oldest. Example: MaxTaskNumber 5, the sixth prepend gives 6 children, and
+            ' Trims while the done list is over MaxTaskNumber, dropping the last child, the
+            ' oldest. Example: MaxTaskNumber 5, the sixth prepend gives 6 children, and
             ' one is removed. MaxTaskNumber must be numeric, because CInt throws on a non-numeric
             ' attribute.
-            If TaskDoneNumber = (intAllowedTaskCount + 1) Then
+            While xeTaskDongList.ChildNodes.Count > intAllowedTaskCount AndAlso xeTaskDongList.HasChildNodes
                 Dim xeTheLaster As XmlElement = xeTaskDongList.LastChild
                 xeTaskDongList.RemoveChild(xeTheLaster)
-            End If
+            End While
         End If
 
         If Not VTaskCrabOutputObject Is Nothing Then
