@@ -148,7 +148,7 @@ Partial Public Class MainWindow
         CreateNewRow4FileExtensionsTable(TFileExtenStructTable, ".mid", EnumTFileType.TAudio, EnumTFileType.TAudio)
         CreateNewRow4FileExtensionsTable(TFileExtenStructTable, ".midi", EnumTFileType.TAudio, EnumTFileType.TAudio)
         CreateNewRow4FileExtensionsTable(TFileExtenStructTable, ".rmi", EnumTFileType.TAudio, EnumTFileType.TAudio)
-        CreateNewRow4FileExtensionsTable(TFileExtenStructTable, ".mka", EnumTFileType.TVideo, EnumTFileType.TVideo)
+        CreateNewRow4FileExtensionsTable(TFileExtenStructTable, ".mka", EnumTFileType.TAudio, EnumTFileType.TAudio)
         CreateNewRow4FileExtensionsTable(TFileExtenStructTable, ".mp3", EnumTFileType.TAudio, EnumTFileType.TAudio)
         CreateNewRow4FileExtensionsTable(TFileExtenStructTable, ".mpa", EnumTFileType.TAudio, EnumTFileType.TAudio)
         CreateNewRow4FileExtensionsTable(TFileExtenStructTable, ".mp2", EnumTFileType.TAudio, EnumTFileType.TAudio)
@@ -370,7 +370,11 @@ Partial Public Class MainWindow
         strC电脑名 = Environment.MachineName
 
         '从第0磁盘开始
+        TreeView4InSources.UpdateLayout()
         tItemNode = TreeView4InSources.ItemContainerGenerator.ContainerFromItem(strC电脑名)
+        If tItemNode Is Nothing Then
+            Return Nothing
+        End If
         tItemNode.IsExpanded = True
         ' UpdateLayout forces the child containers to be generated. Without it, ContainerFromIndex
         ' returns Nothing for items the expansion has just revealed.
@@ -388,6 +392,7 @@ Partial Public Class MainWindow
         Dim ChildOfTree As TreeViewItem = tItemNode
         Dim strHead As String = Nothing
         For i = 0 To strPath.Length - 1
+            Dim bnlMatched As Boolean = False
             For j = 0 To ChildOfTree.Items.Count - 1
                 ti = ChildOfTree.ItemContainerGenerator.ContainerFromIndex(j)
                 If TypeOf ti.Header Is DirectoryInfo Then
@@ -398,6 +403,7 @@ Partial Public Class MainWindow
                     strHead = ti.Header
                 End If
                 If strHead = strPath(i) Then
+                    bnlMatched = True
                     If i = strPath.Length - 1 Or strPath.Length = 1 Then
                         '最后一个
                         bnlNoCrtThumbnail = False
@@ -413,9 +419,13 @@ Partial Public Class MainWindow
                 End If
 
             Next
+            If Not bnlMatched Then
+                ti = Nothing
+                Exit For
+            End If
         Next
         bnlNoCrtThumbnail = False
-        ' ti is the last container visited. When every segment matched, it is the node for strDir.
+        ' When every segment matched, ti is the node for strDir; otherwise it is Nothing.
         Return ti
     End Function
 
