@@ -234,19 +234,20 @@ Public Module Module4GlobalData
 
     Public Function EnCryptoFile2File(InFileName As String, OutFileName As String, sAlgorithm As SymmetricAlgorithm) '用对称算法加密文件输出到文件
         Dim s1 As FileStream = New FileStream(InFileName, FileMode.Open, FileAccess.Read)
-        Dim FileBuffer As Byte() = New Byte(s1.Length) {}
+        Dim FileBuffer As Byte() = New Byte(s1.Length - 1) {}
         s1.Read(FileBuffer, 0, FileBuffer.Length)
         s1.Flush()
         s1.Close()
 
         Dim ms As MemoryStream = New MemoryStream
         Dim cs As CryptoStream = New CryptoStream(ms, sAlgorithm.CreateEncryptor(), CryptoStreamMode.Write)
+        Dim afile As FileStream = Nothing
         Try
             cs.Write(FileBuffer, 0, FileBuffer.Length)
             ' FlushFinalBlock writes the padded last block, so ms holds the whole ciphertext only
             ' after this call.
             cs.FlushFinalBlock()
-            Dim afile As FileStream = New FileStream(OutFileName, FileMode.OpenOrCreate, FileAccess.Write)
+            afile = New FileStream(OutFileName, FileMode.Create, FileAccess.Write)
             Dim bw As BinaryWriter = New BinaryWriter(afile)
             bw.Write(ms.ToArray)
             ms.Flush()
@@ -255,6 +256,9 @@ Public Module Module4GlobalData
             cs.Close()
         Catch ex As Exception
             Return 0
+        Finally
+            If afile IsNot Nothing Then afile.Close()
+            cs.Close()
         End Try
         Return 1
 
@@ -1685,11 +1689,11 @@ Public Module Module4GlobalData
 "</当前文件之带扩展名的文件名> " & vbCrLf &
 "<当前文件大小 visibility=""True"" >" & vbCrLf &
 "</当前文件大小> " & vbCrLf &
-"<当前文件是GIF> visibility=""True"" " & vbCrLf &
+"<当前文件是GIF visibility=""True"" >" & vbCrLf &
 "</当前文件是GIF> " & vbCrLf &
-"<分辨率像素高> visibility=""True"" " & vbCrLf &
+"<分辨率像素高 visibility=""True"" >" & vbCrLf &
 "</分辨率像素高> " & vbCrLf &
-"<分辨率像素宽> visibility=""True"" " & vbCrLf &
+"<分辨率像素宽 visibility=""True"" >" & vbCrLf &
 "</分辨率像素宽> " & vbCrLf &
 "<帧数 visibility=""True"" >" & vbCrLf &
 "</帧数> " & vbCrLf &
