@@ -325,13 +325,17 @@ Public Class visMultiVisibilityConverter
     Implements IMultiValueConverter
 
     Public Function Convert(values() As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements IMultiValueConverter.Convert
-        ' And evaluates both values, not short-circuiting like AndAlso. Both entries must be
-        ' present and convertible to Boolean.
-        If values(0) And values(1) Then
-            Return Visibility.Visible
-        Else
+        ' And evaluates both values, not short-circuiting like AndAlso. Entries that are missing
+        ' or do not convert to Boolean end in Collapsed through the catch.
+        Try
+            If values(0) And values(1) Then
+                Return Visibility.Visible
+            Else
+                Return Visibility.Collapsed
+            End If
+        Catch ex As Exception
             Return Visibility.Collapsed
-        End If
+        End Try
     End Function
 
     Public Function ConvertBack(value As Object, targetTypes() As Type, parameter As Object, culture As Globalization.CultureInfo) As Object() Implements IMultiValueConverter.ConvertBack
@@ -368,11 +372,15 @@ Public Class visOR2MultiVisibilityConverter
 
     Public Function Convert(values() As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements IMultiValueConverter.Convert
         ' Or evaluates both values. Either one being true makes the element visible.
-        If values(0) Or values(1) Then
-            Return Visibility.Visible
-        Else
+        Try
+            If values(0) Or values(1) Then
+                Return Visibility.Visible
+            Else
+                Return Visibility.Collapsed
+            End If
+        Catch ex As Exception
             Return Visibility.Collapsed
-        End If
+        End Try
     End Function
 
     Public Function ConvertBack(value As Object, targetTypes() As Type, parameter As Object, culture As Globalization.CultureInfo) As Object() Implements IMultiValueConverter.ConvertBack
@@ -628,10 +636,10 @@ Public Class dblFileSize2StringConverter
         End While
         ' Repeated division by 1024 picks the unit. For example, 1536 becomes 1.5 with i = 1 and
         ' gives " [1.5 KB]". 5368709120 becomes 5 with i = 3 and gives " [5 GB]". 1023 stays in
-        ' bytes as " [1023 B]". The "###.##" pattern keeps at most two decimals and drops trailing
+        ' bytes as " [1023 B]". The "0.##" pattern keeps at most two decimals and drops trailing
         ' zeros. It formats with the current culture, so the decimal separator follows the thread
         ' culture.
-        Return String.Format(" [{0:###.##}", bites) + " " + Units(i) + "]"
+        Return String.Format(" [{0:0.##}", bites) + " " + Units(i) + "]"
     End Function
 
     Public Function ConvertBack(value As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements IValueConverter.ConvertBack
