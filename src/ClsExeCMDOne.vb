@@ -233,18 +233,21 @@ Public Class ClsExeCMDOne
     End Sub
 
     ''' <summary>
-    ''' Matches the "|"-prefixed form written by AddOneException. Replace removes every occurrence,
-    ''' so duplicates are all dropped at once.
+    ''' Matches the whole "|"-separated code written by AddOneException, so a longer code that
+    ''' starts alike stays. Every occurrence is removed, so duplicates are all dropped at once.
     ''' </summary>
     Public Sub RemoveOneException(
         ByVal TheException As String) Implements IOneCancer.RemoveOneException
         Dim strListValue As String
         Dim strException As String
 
-        strListValue = getTableData(str参数属性表名, "异常", "数值")
-        strException = "|" & TheException
+        strListValue = getTableData(str参数属性表名, "异常", "数值") & "|"
+        strException = "|" & TheException & "|"
         If strListValue.Contains(strException) Then
-            strListValue = strListValue.Replace(strException, "")
+            Do While strListValue.Contains(strException)
+                strListValue = strListValue.Replace(strException, "|")
+            Loop
+            strListValue = strListValue.Substring(0, strListValue.Length - 1)
             setTableData(str参数属性表名, "异常", "数值", strListValue)
 
             If DSSystem.Tables("SystemDevicesTable") IsNot Nothing Then

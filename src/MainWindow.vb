@@ -331,12 +331,15 @@ Partial Public Class MainWindow
         setTableData(str参数属性表名, "异常", "数值", strValue)
     End Sub
     Public Sub RemoveOneException(ByVal TheException As String) Implements IOneCancer.RemoveOneException
-        Dim strValue As String = getTableData(str参数属性表名, "异常", "数值")
-        Dim strSub As String = "|" & TheException
+        Dim strValue As String = getTableData(str参数属性表名, "异常", "数值") & "|"
+        Dim strSub As String = "|" & TheException & "|"
         If strValue.Contains(strSub) Then
-            ' Replace removes every copy of the entry at once. It also cuts a longer entry
-            ' that starts with the same text: removing "ab" from "|abc|ab" leaves "c".
-            strValue = strValue.Replace(strSub, "")
+            ' Every copy of the entry is removed. A longer entry that starts with the same text
+            ' stays: removing "ab" from "|abc|ab" leaves "|abc".
+            Do While strValue.Contains(strSub)
+                strValue = strValue.Replace(strSub, "|")
+            Loop
+            strValue = strValue.Substring(0, strValue.Length - 1)
             setTableData(str参数属性表名, "异常", "数值", strValue)
         End If
     End Sub
