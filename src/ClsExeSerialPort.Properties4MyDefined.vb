@@ -221,12 +221,15 @@ Partial Public Class ClsExeSerialPort
 
     End Sub
     Sub RemoveOneException(ByVal TheException As String) Implements IOneCancer.RemoveOneException
-        Dim T_ErrorString As String = getTableData(str参数属性表名, "异常", "数值")
-        ' The match includes the leading '|'. Replace removes every occurrence, so an exception
-        ' added twice is removed in one call.
-        Dim RexString As String = "|" & TheException
+        Dim T_ErrorString As String = getTableData(str参数属性表名, "异常", "数值") & "|"
+        ' The match is the whole code between two '|', so a longer code that starts alike stays.
+        ' Every occurrence is removed, so an exception added twice is removed in one call.
+        Dim RexString As String = "|" & TheException & "|"
         If T_ErrorString.Contains(RexString) Then
-            T_ErrorString = T_ErrorString.Replace(RexString, "")
+            Do While T_ErrorString.Contains(RexString)
+                T_ErrorString = T_ErrorString.Replace(RexString, "|")
+            Loop
+            T_ErrorString = T_ErrorString.Substring(0, T_ErrorString.Length - 1)
             setTableData(str参数属性表名, "异常", "数值", T_ErrorString)
             If DSSystem.Tables("SystemDevicesTable") IsNot Nothing Then
                 setTableData("SystemDevicesTable", ID, "异常", T_ErrorString)
@@ -459,7 +462,10 @@ Partial Public Class ClsExeSerialPort
         End Get
         Set(value As DataTable)
             dt通用表 = value
-            ' Requires a non-Nothing table; value.TableName is read unconditionally.
+            If value Is Nothing Then
+                setTableData(str参数属性表名, "通用表名", "数值", Nothing)
+                Return
+            End If
             setTableData(str参数属性表名, "通用表名", "数值", value.TableName)
         End Set
     End Property
