@@ -901,13 +901,13 @@ Partial Public Class MainWindow
             Ele4TaskDoneList.PrependChild(EleTask4RunningItem)
             Dim iMax4DoneList As Integer
             iMax4DoneList = Ele4TaskDoneList.GetAttribute("MaxTaskNumber")
-            ' Only one trailing entry is removed, and only when the count is exactly one
-            ' over MaxTaskNumber. The cap holds as long as each call adds a single item.
-            If Ele4TaskDoneList.ChildNodes.Count = (iMax4DoneList + 1) Then
+            ' Trailing entries are removed while the count is over MaxTaskNumber, also after the
+            ' limit was lowered.
+            While Ele4TaskDoneList.ChildNodes.Count > iMax4DoneList AndAlso Ele4TaskDoneList.HasChildNodes
                 Dim Ele4TaskNodeLastChild As XmlElement
                 Ele4TaskNodeLastChild = Ele4TaskDoneList.LastChild
                 Ele4TaskDoneList.RemoveChild(Ele4TaskNodeLastChild)
-            End If
+            End While
         End If
     End Sub
 #End Region
