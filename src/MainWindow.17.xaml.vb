@@ -42,6 +42,7 @@ Partial Public Class MainWindow
                     End If
                     Sub_ME4AVPlayNow.Position = TimeSpan.FromSeconds(dblTest)
             End Select
+            bnlFlag4SubAVTick = False
         End If
     End Sub
 
