@@ -75,7 +75,7 @@ Partial Public Class MainWindow
         End If
         If (intNewValue > ScaleXMin) And (intNewValue < ScaleXMax) Then
             VIMG显示屏Y缩放 = intNewValue
-            adrDisplayAreaAdorner4Video.InvalidateVisual()
+            adrDisplayAreaAdorner4Image.InvalidateVisual()
         End If
 
 
