@@ -575,8 +575,8 @@ Partial Public Class MainWindow
         Select Case eFileType
             Case EnumTFileType.TPic, EnumTFileType.TGif
 
-                Dim gifDecoder = System.Windows.Media.Imaging.BitmapDecoder.Create(System.IO.File.OpenRead(strFilePath),
-                                                                         BitmapCreateOptions.PreservePixelFormat, BitmapCacheOption.Default)
+                Dim gifDecoder = System.Windows.Media.Imaging.BitmapDecoder.Create(New Uri(strFilePath),
+                                                                         BitmapCreateOptions.PreservePixelFormat, BitmapCacheOption.OnLoad)
                 '获取并设置文件的宽高信息
 
 
