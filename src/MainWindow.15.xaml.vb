@@ -542,8 +542,8 @@ Partial Public Class MainWindow
 
     ''' <summary>
     ''' Divides by 1024 until the value is below 1024; for example, 1536 gives "1.5  KB", with two
-    ''' spaces before the unit. The format turns zero into an empty string, so 0 gives "  B". The
-    ''' table ends at PB, so inti must stay at 5 or less.
+    ''' spaces before the unit, and 0 gives "0  B". The table ends at PB, so inti must stay at 5
+    ''' or less.
     ''' </summary>
     Private Function FileSizeConver(lFileSize As Double) As String
         Dim arrayCount As String() = New String() {"B", "KB", "MB", "GB", "TB", "PB"}
@@ -556,7 +556,7 @@ Partial Public Class MainWindow
 
         Loop
 
-        Return String.Format("{0:###.##}", lFileSize) & "  " & arrayCount(inti)
+        Return String.Format("{0:0.##}", lFileSize) & "  " & arrayCount(inti)
 
     End Function
 

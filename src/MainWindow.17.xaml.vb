@@ -68,14 +68,13 @@ Partial Public Class MainWindow
         Dim fi As New IO.FileInfo(V副屏SourcePath)
         Dim doubleLength As Double = fi.Length
         ' Divides by 1024 until the value is under 1024, moving one unit up each time. For
-        ' example, 1,572,864 bytes gives 1.5 and " [1.5 MB]". A zero-byte file prints no digits,
-        ' because the "###.##" format shows nothing for zero.
+        ' example, 1,572,864 bytes gives 1.5 and " [1.5 MB]", and a zero-byte file " [0 B]".
         While doubleLength >= num
             doubleLength = doubleLength / num
             i += 1
         End While
 
-        result = " [" & doubleLength.ToString("###.##") & " " & suffixes(i) & "]"
+        result = " [" & doubleLength.ToString("0.##") & " " & suffixes(i) & "]"
         Sub_ScreenOnFileName.Text = Path.GetFileName(V副屏SourcePath)
         Sub_ScreenOnFileSize.Text = result
 

@@ -269,8 +269,8 @@ Partial Public Class MainWindow
         End While
 
         ' Sizes are divided by 1024 until below 1024. For example, 1,536 bytes gives " [1.5 KB]".
-        ' The "###.##" pattern prints nothing for a value of zero.
-        FileSizeLenNowf = String.Format(" [{0:###.##}", vFileSize) & " " & FileSizeSuffixes(i) & "]"
+        ' A zero-byte file gives " [0 B]".
+        FileSizeLenNowf = String.Format(" [{0:0.##}", vFileSize) & " " & FileSizeSuffixes(i) & "]"
 
         Sub_ScreenIIOnFileName.Text = Path.GetFileName(V副屏IISourcePath)
         Sub_ScreenIIOnFileSize.Text = FileSizeLenNowf
