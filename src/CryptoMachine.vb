@@ -15,19 +15,19 @@ Class CryptoMachine
     Public Shared Sub SubEnCryptoFile2File(ByVal strInputFile As String, ByVal strOutPutEnFile As String, ByVal EnumCryptoT As enumCryptoType, ByVal strPassword As String)
 
         Try
-            Using EncryptedStream As MemoryStream = New MemoryStream(File.ReadAllBytes(strInputFile))
-                Using DecrpytedStream As MemoryStream = New MemoryStream()
+            Using PlainInputStream As MemoryStream = New MemoryStream(File.ReadAllBytes(strInputFile))
+                Using EncryptedStream As MemoryStream = New MemoryStream()
 
-                    SubKernelEnDeCryptoMachine((EncryptedStream), (DecrpytedStream), strPassword, DefaultSalt, EnumCryptoT, True)
+                    SubKernelEnDeCryptoMachine(PlainInputStream, EncryptedStream, strPassword, DefaultSalt, EnumCryptoT, True)
 
-                    Dim OriginalData() As Byte = DecrpytedStream.ToArray()
-                    Using ZippedFileStream As FileStream = New FileStream(strOutPutEnFile, FileMode.Create)
-                        ZippedFileStream.Write(OriginalData, 0, OriginalData.Length)
-                        ZippedFileStream.Close()
+                    Dim EncryptedData() As Byte = EncryptedStream.ToArray()
+                    Using OutputFileStream As FileStream = New FileStream(strOutPutEnFile, FileMode.Create)
+                        OutputFileStream.Write(EncryptedData, 0, EncryptedData.Length)
+                        OutputFileStream.Close()
                     End Using
 
+                    PlainInputStream.Close()
                     EncryptedStream.Close()
-                    DecrpytedStream.Close()
                 End Using
             End Using
 
@@ -44,17 +44,17 @@ Class CryptoMachine
 
         Try
 
-            Using ZippedFileStream As MemoryStream = New MemoryStream(File.ReadAllBytes(strInputFile))
+            Using EncryptedStream As MemoryStream = New MemoryStream(File.ReadAllBytes(strInputFile))
 
-                Dim DecrpytedMemoryStream As MemoryStream = KernelEnDeCryptoMachine(ZippedFileStream, strPassword, DefaultSalt, EnumCryptoT, False)
+                Dim DecrpytedMemoryStream As MemoryStream = KernelEnDeCryptoMachine(EncryptedStream, strPassword, DefaultSalt, EnumCryptoT, False)
 
                 Dim OriginalData() As Byte = DecrpytedMemoryStream.ToArray()
-                Using ZippedFileStream__1 As FileStream = New FileStream(strOutPutDeFile, FileMode.Create)
-                    ZippedFileStream__1.Write(OriginalData, 0, OriginalData.Length)
-                    ZippedFileStream__1.Close()
+                Using OutputFileStream As FileStream = New FileStream(strOutPutDeFile, FileMode.Create)
+                    OutputFileStream.Write(OriginalData, 0, OriginalData.Length)
+                    OutputFileStream.Close()
                 End Using
 
-                ZippedFileStream.Close()
+                EncryptedStream.Close()
                 DecrpytedMemoryStream.Close()
             End Using
 
@@ -67,12 +67,12 @@ Class CryptoMachine
     Public Shared Function EnCryptoString2string(ByVal String4EnCrypto As String, ByVal EnumCryptoT As enumCryptoType, ByVal strPassword As String) As String
         Dim returnString As String = ""
         Try
-            Using CryptedMemoryStream As New MemoryStream(System.Text.Encoding.[Default].GetBytes(String4EnCrypto.Trim(" "c)))
-                Using DecrpytedStream As New MemoryStream()
-                    SubKernelEnDeCryptoMachine(CryptedMemoryStream, DecrpytedStream, strPassword, DefaultSalt, EnumCryptoT, True)
-                    returnString = Convert.ToBase64String(DecrpytedStream.ToArray())
-                    CryptedMemoryStream.Close()
-                    DecrpytedStream.Close()
+            Using PlainMemoryStream As New MemoryStream(System.Text.Encoding.[Default].GetBytes(String4EnCrypto.Trim(" "c)))
+                Using EncryptedStream As New MemoryStream()
+                    SubKernelEnDeCryptoMachine(PlainMemoryStream, EncryptedStream, strPassword, DefaultSalt, EnumCryptoT, True)
+                    returnString = Convert.ToBase64String(EncryptedStream.ToArray())
+                    PlainMemoryStream.Close()
+                    EncryptedStream.Close()
                     Return returnString
                 End Using
             End Using
@@ -187,21 +187,21 @@ Class CryptoMachine
             Transform = SymmAlgorithm.CreateDecryptor(SymmAlgorithm.Key, SymmAlgorithm.IV)
         End If
 
-        Dim DecryptStream As New MemoryStream()
+        Dim OutputStream As New MemoryStream()
         Try
-            Using CryptoStream As New CryptoStream(DecryptStream, Transform, CryptoStreamMode.Write)
-                Dim OriginalData() As Byte = InputMemoryStream.ToArray()
-                CryptoStream.Write(OriginalData, 0, OriginalData.Length)
+            Using CryptoStream As New CryptoStream(OutputStream, Transform, CryptoStreamMode.Write)
+                Dim InputData() As Byte = InputMemoryStream.ToArray()
+                CryptoStream.Write(InputData, 0, InputData.Length)
                 CryptoStream.FlushFinalBlock()
                 CryptoStream.Close()
             End Using
         Catch ex As Exception
             MsgBox(ex.ToString())
-            DecryptStream = Nothing
+            OutputStream = Nothing
         End Try
 
 
-        Return DecryptStream
+        Return OutputStream
     End Function
 
 #End Region
