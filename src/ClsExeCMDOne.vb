@@ -330,45 +330,45 @@ Public Class ClsExeCMDOne
     End Property
     Public Property SlaverList As List(Of String) Implements IOneCancer.SlaverList
         Get
-            Dim strMasters As String
+            Dim strSlavers As String
 
-            strMasters = 参数属性表.ExtendedProperties("下级")
-            Return UnSerializeSting2ListOfString(strMasters, mySlaverList)
+            strSlavers = 参数属性表.ExtendedProperties("下级")
+            Return UnSerializeSting2ListOfString(strSlavers, mySlaverList)
         End Get
         Set(value As List(Of String))
-            Dim strMasters As String
-            strMasters = SerializeListOfString2String(value)
-            参数属性表.ExtendedProperties("下级") = strMasters
+            Dim strSlavers As String
+            strSlavers = SerializeListOfString2String(value)
+            参数属性表.ExtendedProperties("下级") = strSlavers
             OnPropertyChanged("MySlavers")
         End Set
     End Property
     Public Property 同事List As List(Of String) Implements IOneCancer.同事List
         Get
-            Dim strMasters As String
+            Dim str同事s As String
 
-            strMasters = 参数属性表.ExtendedProperties("同事")
-            Return UnSerializeSting2ListOfString(strMasters, my同事List)
+            str同事s = 参数属性表.ExtendedProperties("同事")
+            Return UnSerializeSting2ListOfString(str同事s, my同事List)
         End Get
         Set(value As List(Of String))
-            Dim strMasters As String
-            strMasters = SerializeListOfString2String(value)
-            参数属性表.ExtendedProperties("同事") = strMasters
+            Dim str同事s As String
+            str同事s = SerializeListOfString2String(value)
+            参数属性表.ExtendedProperties("同事") = str同事s
             OnPropertyChanged("MyPartners")
         End Set
     End Property
 
     Public Property UIStyle4Status As List(Of String) Implements IOneCancer.UIStyle4Status
         Get
-            Dim strMasters As String
+            Dim strUIStyles As String
 
-            strMasters = 参数属性表.ExtendedProperties("UIStyleName4Status")
-            Return UnSerializeSting2ListOfString(strMasters, myUIStyle4Status)
+            strUIStyles = 参数属性表.ExtendedProperties("UIStyleName4Status")
+            Return UnSerializeSting2ListOfString(strUIStyles, myUIStyle4Status)
         End Get
         Set(value As List(Of String))
-            Dim strMasters As String
+            Dim strUIStyles As String
 
-            strMasters = SerializeListOfString2String(value)
-            参数属性表.ExtendedProperties("UIStyleName4Status") = strMasters
+            strUIStyles = SerializeListOfString2String(value)
+            参数属性表.ExtendedProperties("UIStyleName4Status") = strUIStyles
             OnPropertyChanged("UIStyle4Status")
         End Set
     End Property
@@ -1207,14 +1207,14 @@ Public Class ClsExeCMDOne
     Public Function Get同名图片序列文件合集() As String
 
         Dim statementTotal As String = ""
-        Dim strFolderPath, strSingPicFullPath, strFileName As String
+        Dim strFolderPath, strPicSequencePath, strFileName As String
         strFolderPath = Get表某行某项值(通用表, "输出目录", "数值")
         strFileName = Get表某行某项值(通用表, "当前文件之只文件名", "数值")
 
         ' %06d is the tool's sequence pattern: frames are numbered with six zero-padded digits,
         ' for example clip_000001.jpg.
-        strSingPicFullPath = strFolderPath & "\" & strFileName & "_%06d.jpg"
-        statementTotal = """" & strSingPicFullPath & """"
+        strPicSequencePath = strFolderPath & "\" & strFileName & "_%06d.jpg"
+        statementTotal = """" & strPicSequencePath & """"
 
         Return statementTotal
     End Function
@@ -1227,7 +1227,7 @@ Public Class ClsExeCMDOne
     Public Function Get等长切割模组() As String
         Dim statementTotal As String = ""
         Dim strOutputFolderPath, strFileName, strExtension As String
-        Dim 起始时间, 定长时间, strTimeSplited As String
+        Dim 起始时间, 定长时间, strQuotedPartPath As String
         Dim 当前文件所长时间 As Integer = Get表某行某项值(通用表, "F_当前文件时间总长秒值", "数值")
         Dim int定长时间 As Integer = Get表某行某项值(通用表, "F_VDP分割定长时间", "数值")
 
@@ -1240,18 +1240,18 @@ Public Class ClsExeCMDOne
         起始时间 = ""
         定长时间 = int定长时间.ToString
 
-        Dim ass1 As String = strOutputFolderPath & "\" & strFileName & "_P"
+        Dim strPartPath As String = strOutputFolderPath & "\" & strFileName & "_P"
         ' Only the first part's path is recorded as the output file.
-        Me.输出文件全路径 = ass1 & "0" & strExtension
+        Me.输出文件全路径 = strPartPath & "0" & strExtension
         ' The upper bound is inclusive. For example, a 125-second file cut into 60-second parts
         ' gives 125 \ 60 = 2, so parts 0, 1 and 2 start at 0, 60 and 120 and are written as
         ' name_P0, name_P1 and name_P2 plus the extension.
         For intJ As Integer = 0 To 当前文件所长时间 \ int定长时间
             起始时间 = CStr(int定长时间 * intJ)
             '注意 起始时间和定长时间都是字符串与数字的关系！
-            ass1 = strOutputFolderPath & "\" & strFileName & "_P" & CStr(intJ) & strExtension
-            strTimeSplited = """" & ass1 & """"
-            statementTotal += String.Format(" -ss {0} -t {1}  {2} ", 起始时间, 定长时间, strTimeSplited)
+            strPartPath = strOutputFolderPath & "\" & strFileName & "_P" & CStr(intJ) & strExtension
+            strQuotedPartPath = """" & strPartPath & """"
+            statementTotal += String.Format(" -ss {0} -t {1}  {2} ", 起始时间, 定长时间, strQuotedPartPath)
         Next
 
         Return statementTotal

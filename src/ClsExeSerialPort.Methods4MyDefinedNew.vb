@@ -495,11 +495,11 @@ Partial Public Class ClsExeSerialPort
     Public Function Get当前文件名的随机文件名同扩展() As String
         Dim strDir As String = Get表某行某项值(通用表, "输出目录", "数值")
         Dim strNow0_File As String = Get表某行某项值(通用表, "当前文件之只文件名", "数值")
-        Dim strNow0_File_Rhm As String = Get表某行某项值(通用表, "当前文件之扩展名", "数值")
+        Dim strNow0_File_Ext As String = Get表某行某项值(通用表, "当前文件之扩展名", "数值")
         Dim RandomFileName As String = System.IO.Path.GetRandomFileName()
 
-        Dim tmp20171212 As String = strDir & "\" & strNow0_File & "_" & RandomFileName
-        Dim RetString As String = System.IO.Path.ChangeExtension(tmp20171212, ".gif")
+        Dim strRandomPath As String = strDir & "\" & strNow0_File & "_" & RandomFileName
+        Dim RetString As String = System.IO.Path.ChangeExtension(strRandomPath, ".gif")
 
         ' Double quotes keep a path that contains spaces together as one command-line argument.
         Return """" & RetString & """"
@@ -524,26 +524,26 @@ Partial Public Class ClsExeSerialPort
         ' CInt throws on an empty value. A cut length of 0 makes the integer division below throw
         ' DivideByZeroException.
         Dim intNow0_Time As Integer = CInt(Get表某行某项值(通用表, "F_当前文件时间总长秒值", "数值"))
-        Dim intAV_Time As Integer = CInt(Get表某行某项值(通用表, "F_VDP分割定长时间", "数值"))
+        Dim intPartLength As Integer = CInt(Get表某行某项值(通用表, "F_VDP分割定长时间", "数值"))
         Dim strDir As String = Get表某行某项值(通用表, "输出目录", "数值")
         Dim strNow0_File As String = Get表某行某项值(通用表, "当前文件之只文件名", "数值")
-        Dim strNow0_File_Rhm As String = Get表某行某项值(通用表, "当前文件之扩展名", "数值")
+        Dim strNow0_File_Ext As String = Get表某行某项值(通用表, "当前文件之扩展名", "数值")
 
-        Dim strNowSsss As String = ""
-        Dim strNowTTTT As String = intAV_Time.ToString
+        Dim strStartTime As String = ""
+        Dim strPartLength As String = intPartLength.ToString
         Dim strTemJ As String = ""
         Dim strNow0_File_Full As String = strDir & "\" & strNow0_File & "_P"
-        输出文件全路径 = strNow0_File_Full & "0" & strNow0_File_Rhm
+        输出文件全路径 = strNow0_File_Full & "0" & strNow0_File_Ext
 
         ' Worked example: 125 s total cut into 60 s parts gives 125 \ 60 = 2, so three parts start
         ' at 0, 60 and 120. An exact 120 s total also gives three parts, the last one starting at
         ' 120.
-        For i = 0 To intNow0_Time \ intAV_Time
-            strNowSsss = (intAV_Time * i)
-            strTemJ = strDir & "\" & strNow0_File & "_P" & CStr(i) & strNow0_File_Rhm
+        For i = 0 To intNow0_Time \ intPartLength
+            strStartTime = (intPartLength * i)
+            strTemJ = strDir & "\" & strNow0_File & "_P" & CStr(i) & strNow0_File_Ext
             strNow0_File_Full = """" & strTemJ & """"
             ' Part 1 of the example above gives ` -ss 60 -t 60  "out\clip_P1.mp4" `.
-            strTemJ = String.Format(" -ss {0} -t {1}  {2} ", strNowSsss, strNowTTTT, strNow0_File_Full)
+            strTemJ = String.Format(" -ss {0} -t {1}  {2} ", strStartTime, strPartLength, strNow0_File_Full)
             RetString = RetString & strTemJ
         Next
         Return RetString

@@ -1111,19 +1111,19 @@ Public Module Module4GlobalData
         If File.Exists(系统配置文件全路径dat) Then
             Try
                 Using MS_TMP As MemoryStream = New MemoryStream(File.ReadAllBytes(系统配置文件全路径dat))
-                    Using msEn As MemoryStream = New MemoryStream
+                    Using msDe As MemoryStream = New MemoryStream
                         Dim mybyte As Byte()
-                        CryptoMachine.SubKernelEnDeCryptoMachine(MS_TMP, msEn, glob通行令, CryptoMachine.DefaultSalt, CryptoMachine.enumCryptoType.AES, False)
-                        mybyte = msEn.ToArray
-                        Using msEn2 As MemoryStream = New MemoryStream(mybyte)
+                        CryptoMachine.SubKernelEnDeCryptoMachine(MS_TMP, msDe, glob通行令, CryptoMachine.DefaultSalt, CryptoMachine.enumCryptoType.AES, False)
+                        mybyte = msDe.ToArray
+                        Using msDe2 As MemoryStream = New MemoryStream(mybyte)
                             ' The file carries its own schema, so ReadXml on the empty data set
                             ' recreates the tables, column types and keys. The name is then forced
                             ' to 系统配置, whatever the file holds.
-                            DSSystem.ReadXml(msEn2)
+                            DSSystem.ReadXml(msDe2)
                             DSSystem.DataSetName = 系统配置
-                            msEn2.Close()
+                            msDe2.Close()
                         End Using
-                        msEn.Close()
+                        msDe.Close()
                         MS_TMP.Close()
                     End Using
                 End Using
@@ -1144,17 +1144,17 @@ Public Module Module4GlobalData
         If File.Exists(User配置文件全路径dat) Then
             Try
                 Using MS_TMP As MemoryStream = New MemoryStream(File.ReadAllBytes(User配置文件全路径dat))
-                    Using msEn As MemoryStream = New MemoryStream
+                    Using msDe As MemoryStream = New MemoryStream
                         Dim mybyte As Byte()
-                        CryptoMachine.SubKernelEnDeCryptoMachine(MS_TMP, msEn, glob通行令, CryptoMachine.DefaultSalt, CryptoMachine.enumCryptoType.AES, False)
-                        mybyte = msEn.ToArray
+                        CryptoMachine.SubKernelEnDeCryptoMachine(MS_TMP, msDe, glob通行令, CryptoMachine.DefaultSalt, CryptoMachine.enumCryptoType.AES, False)
+                        mybyte = msDe.ToArray
 
-                        Using msEn2 As MemoryStream = New MemoryStream(mybyte)
-                            XmlDoc4UserConfig.Load(msEn2)
-                            msEn2.Close()
+                        Using msDe2 As MemoryStream = New MemoryStream(mybyte)
+                            XmlDoc4UserConfig.Load(msDe2)
+                            msDe2.Close()
                         End Using
 
-                        msEn.Close()
+                        msDe.Close()
                         MS_TMP.Close()
                     End Using
                 End Using
