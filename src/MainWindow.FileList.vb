@@ -162,8 +162,8 @@ Partial Public Class MainWindow
         fileDlg.RestoreDirectory = True
         If DataGrid4DeviceTable.SelectedItem Is Nothing Then Exit Sub
         Dim DeviceName As String = DataGrid4DeviceTable.SelectedItem("名称")
-        Dim fileLable As System.Windows.Forms.DialogResult = fileDlg.ShowDialog
-        If fileLable = System.Windows.Forms.DialogResult.OK Then
+        Dim dlgResult As System.Windows.Forms.DialogResult = fileDlg.ShowDialog
+        If dlgResult = System.Windows.Forms.DialogResult.OK Then
             Dim ImPortPak As String = fileDlg.FileName
             ImportLanguagePacket(DeviceName, ImPortPak)
             MsgBox("import done!")
@@ -231,13 +231,13 @@ Partial Public Class MainWindow
                 Exit Sub
 
             End If
-            Dim TypeName As String
-            TypeName = Me.DataGrid4DeviceTable.SelectedItem("名称")
-            If TypeName = "CondensedTimeSpaceTX" Then
+            Dim strDeviceName As String
+            strDeviceName = Me.DataGrid4DeviceTable.SelectedItem("名称")
+            If strDeviceName = "CondensedTimeSpaceTX" Then
                 Exit Sub
             End If
             Try
-                Me.GlobBlackBoxPickedNow = globAllCancers(TypeName)
+                Me.GlobBlackBoxPickedNow = globAllCancers(strDeviceName)
             Catch ex As Exception
                 MsgBox(ex.ToString)
 
@@ -273,24 +273,24 @@ Partial Public Class MainWindow
     End Sub
 
     Private Function IsShowingFile4Filter(TFileItem) As Boolean
-        Dim jinxing As Boolean = False
+        Dim bnlIsShowing As Boolean = False
         Select Case CType(TFileItem, clsFileThumbnailInfo).FEnumFileType
             Case EnumTFileType.TGif
-                jinxing = Me.VCGifIsChecked
+                bnlIsShowing = Me.VCGifIsChecked
 
             Case EnumTFileType.TPic
-                jinxing = Me.VCPicIsChecked
+                bnlIsShowing = Me.VCPicIsChecked
             Case EnumTFileType.TVideo
-                jinxing = Me.VCVideoIsChecked
+                bnlIsShowing = Me.VCVideoIsChecked
             Case EnumTFileType.TAudio
-                jinxing = Me.VCAudioIsChecked
+                bnlIsShowing = Me.VCAudioIsChecked
             Case EnumTFileType.TDoc
-                jinxing = Me.VCDocIsChecked
+                bnlIsShowing = Me.VCDocIsChecked
             Case Else
-                jinxing = Me.VCOthersIsChecked
+                bnlIsShowing = Me.VCOthersIsChecked
         End Select
 
-        Return jinxing
+        Return bnlIsShowing
     End Function
 
     Private Sub chk4Output2Screen_Checked(sender As Object, e As RoutedEventArgs)
@@ -328,11 +328,11 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub BBtn4HalfNumberOfFileList_Click(sender As Object, e As RoutedEventArgs) Handles Btn4HalfNumberOfFileList.Click
-        Dim xinde = Me.VCHalfNumberOfFilesInView + 1
-        If xinde > 16 Then
+        Dim intNewHalfNumber = Me.VCHalfNumberOfFilesInView + 1
+        If intNewHalfNumber > 16 Then
             Me.VCHalfNumberOfFilesInView = 6
         Else
-            Me.VCHalfNumberOfFilesInView = xinde
+            Me.VCHalfNumberOfFilesInView = intNewHalfNumber
         End If
         Me.Btn4HalfNumberOfFileList.Content = "列表可见文件的半数：" & Me.VCHalfNumberOfFilesInView
 
@@ -341,8 +341,8 @@ Partial Public Class MainWindow
     Private Sub Action4NextFileInFileList()
         '如果是帧浏览模式，选择文件在GIF帧间切换，否则聚焦到下一个文件[并滚动列表]
         If Me.VCFrameViewIsChecked And Me.V当前文件是GIF And 0 = Me.VCFileViewModeIsChecked Then
-            Dim xxx = Me.ListBox4GifFlames.SelectedIndex + 1
-            Me.ListBox4GifFlames.SelectedIndex = IIf(xxx > Me.ListBox4GifFlames.Items.Count - 1, 0, xxx)
+            Dim intNewIndex = Me.ListBox4GifFlames.SelectedIndex + 1
+            Me.ListBox4GifFlames.SelectedIndex = IIf(intNewIndex > Me.ListBox4GifFlames.Items.Count - 1, 0, intNewIndex)
             Me.ListBox4GifFlames.ScrollIntoView(Me.ListBox4GifFlames.SelectedItem)
         Else
             Me.FilesListView4OP.MoveCurrentToNext()
@@ -357,8 +357,8 @@ Partial Public Class MainWindow
 
     Private Sub Action4PreFileInFileList()
         If Me.VCFrameViewIsChecked And Me.V当前文件是GIF And 0 = Me.VCFileViewModeIsChecked Then
-            Dim xxx = Me.ListBox4GifFlames.SelectedIndex - 1
-            Me.ListBox4GifFlames.SelectedIndex = IIf(xxx < 0, Me.ListBox4GifFlames.Items.Count - 1, xxx)
+            Dim intNewIndex = Me.ListBox4GifFlames.SelectedIndex - 1
+            Me.ListBox4GifFlames.SelectedIndex = IIf(intNewIndex < 0, Me.ListBox4GifFlames.Items.Count - 1, intNewIndex)
             Me.ListBox4GifFlames.ScrollIntoView(Me.ListBox4GifFlames.SelectedItem)
         Else
             Me.FilesListView4OP.MoveCurrentToPrevious()
@@ -381,13 +381,13 @@ Partial Public Class MainWindow
         Else
             tTemp = Me.FilesListView4OP.CurrentPosition + Me.VCFileNumber4View
             Me.FilesListView4OP.MoveCurrentToPosition(IIf(tTemp > Me.FilesListView4OP.Count - Me.VCFileNumber4View, 0, tTemp))
-            Dim XinSortingIndex As Integer = tTemp + Me.VCHalfNumberOfFilesInView
-            If XinSortingIndex > Me.FilesListView4OP.Count - 1 Then
-                XinSortingIndex = Me.FilesListView4OP.CurrentPosition
+            Dim intScrollToIndex As Integer = tTemp + Me.VCHalfNumberOfFilesInView
+            If intScrollToIndex > Me.FilesListView4OP.Count - 1 Then
+                intScrollToIndex = Me.FilesListView4OP.CurrentPosition
 
             End If
-            Dim ListUINotJudgeIfHitFocus = (Me.FilesListView4OP.GetItemAt(XinSortingIndex))
-            Me.ListBox4FoldFiles.ScrollIntoView(ListUINotJudgeIfHitFocus)
+            Dim itemToShow = Me.FilesListView4OP.GetItemAt(intScrollToIndex)
+            Me.ListBox4FoldFiles.ScrollIntoView(itemToShow)
 
         End If
     End Sub
@@ -402,12 +402,12 @@ Partial Public Class MainWindow
         Else
             tTemp = Me.FilesListView4OP.CurrentPosition - Me.VCFileNumber4View
             Me.FilesListView4OP.MoveCurrentToPosition(IIf(tTemp < 0, Me.FilesListView4OP.Count - 1, tTemp))
-            Dim XinSortingIndex As Integer = tTemp - Me.VCHalfNumberOfFilesInView
-            If XinSortingIndex < 0 Then
-                XinSortingIndex = Me.FilesListView4OP.CurrentPosition
+            Dim intScrollToIndex As Integer = tTemp - Me.VCHalfNumberOfFilesInView
+            If intScrollToIndex < 0 Then
+                intScrollToIndex = Me.FilesListView4OP.CurrentPosition
             End If
-            Dim ListUINotJudgeIfHitFocus = (Me.FilesListView4OP.GetItemAt(XinSortingIndex))
-            Me.ListBox4FoldFiles.ScrollIntoView(ListUINotJudgeIfHitFocus)
+            Dim itemToShow = Me.FilesListView4OP.GetItemAt(intScrollToIndex)
+            Me.ListBox4FoldFiles.ScrollIntoView(itemToShow)
 
         End If
     End Sub
@@ -436,13 +436,13 @@ Partial Public Class MainWindow
                 Me.TheFileNow = analyzeOneFile(TFileItem.strOriginFilePath, TFileItem.FEnumFileType)
                 Me.lbl4FileInfo.DataContext = Me.TheFileNow
 
-                Dim xxxx As XmlElement = XmlDoc4UserConfig.DocumentElement.SelectSingleNode("/AppUserConofig/MainWinUI/FileListBoard/OutputPorts")
+                Dim xeOutputPorts As XmlElement = XmlDoc4UserConfig.DocumentElement.SelectSingleNode("/AppUserConofig/MainWinUI/FileListBoard/OutputPorts")
                 Dim bnlInputMapping2SubScr As Boolean
-                For Each yyy As XmlElement In xxxx
+                For Each xePort As XmlElement In xeOutputPorts
                     Dim PortNmae As String
 
-                    PortNmae = yyy.GetAttribute("Name")
-                    bnlInputMapping2SubScr = yyy.GetAttribute("IsChecked")
+                    PortNmae = xePort.GetAttribute("Name")
+                    bnlInputMapping2SubScr = xePort.GetAttribute("IsChecked")
 
                     Select Case PortNmae
                         Case "EMainScreen"
