@@ -36,7 +36,7 @@ Partial Public Class MainWindow
     Private Function AngleIn3Point(ByVal PCen As Point, ByVal Pfirst As Point, ByVal Psencond As Point) As Double
         Dim Radio1 As Double
         Dim A, B, C As Double
-        Dim dAc, Radio2, result As Double
+        Dim dAc, dblRadians, result As Double
         A = Pfirst.X - PCen.X
         B = Psencond.X - PCen.X
         C = Pfirst.Y - PCen.Y
@@ -46,8 +46,8 @@ Partial Public Class MainWindow
         ' the NaN on as the result.
         Radio1 = Math.Sqrt(A ^ 2 + C ^ 2) * Math.Sqrt(B ^ 2 + dAc ^ 2)
 
-        Radio2 = Math.Acos((A * B + C * dAc) / Radio1)
-        result = Radio2 * 180 / Math.PI
+        dblRadians = Math.Acos((A * B + C * dAc) / Radio1)
+        result = dblRadians * 180 / Math.PI
         Return result
     End Function
 #End Region
@@ -66,15 +66,15 @@ Partial Public Class MainWindow
         ctl4ar.Cursor = System.Windows.Input.Cursors.ScrollAll
         ' Same step as the union view: 120 per notch gives 0.06, and scrolling up lowers the
         ' scale.
-        Dim intDelta As Double = e.Delta / 2000
-        Dim intNewValue = VIMG显示屏X缩放 - intDelta
+        Dim dblDelta As Double = e.Delta / 2000
+        Dim dblNewValue = VIMG显示屏X缩放 - dblDelta
         ' Flag4ShowMode is set to 3 on zoom, to 2 on an edge press and to 1 on a middle press.
         handler4image.Flag4ShowMode = 3
-        If (intNewValue > ScaleXMin) And (intNewValue < ScaleXMax) Then
-            VIMG显示屏X缩放 = intNewValue
+        If (dblNewValue > ScaleXMin) And (dblNewValue < ScaleXMax) Then
+            VIMG显示屏X缩放 = dblNewValue
         End If
-        If (intNewValue > ScaleXMin) And (intNewValue < ScaleXMax) Then
-            VIMG显示屏Y缩放 = intNewValue
+        If (dblNewValue > ScaleXMin) And (dblNewValue < ScaleXMax) Then
+            VIMG显示屏Y缩放 = dblNewValue
             adrDisplayAreaAdorner4Image.InvalidateVisual()
         End If
 
@@ -139,12 +139,11 @@ Partial Public Class MainWindow
                 ' Vertical drag sets the rotation at 50 units of movement per angle unit. Dragging
                 ' down on the right edge raises the angle, and dragging down on the left edge
                 ' lowers it.
-                Dim yyy = (pntNew.Y - pntPreviousLocation4M.Y) / 50
-                Dim temp = VIMG显示屏旋转角度
+                Dim dblAngleOffset = (pntNew.Y - pntPreviousLocation4M.Y) / 50
                 If bnlOnTurnRightClock Then
-                    VIMG显示屏旋转角度 = temp + yyy
+                    VIMG显示屏旋转角度 += dblAngleOffset
                 Else
-                    VIMG显示屏旋转角度 = temp - yyy
+                    VIMG显示屏旋转角度 -= dblAngleOffset
                 End If
             End If
 
@@ -164,13 +163,13 @@ Partial Public Class MainWindow
     Private Sub WebTxtFileViewer_MouseWheel(sender As Object, e As MouseWheelEventArgs) Handles WebTxtFileViewer.MouseWheel
         Dim ctl4ar As FrameworkElement = sender
         ctl4ar.Cursor = System.Windows.Input.Cursors.ScrollAll
-        Dim intDelta As Double = e.Delta / 2000
-        Dim intNewValue = VTXT显示屏X缩放 - intDelta
-        If (intNewValue > ScaleXMin) And (intNewValue < ScaleXMax) Then
-            VTXT显示屏X缩放 = intNewValue
+        Dim dblDelta As Double = e.Delta / 2000
+        Dim dblNewValue = VTXT显示屏X缩放 - dblDelta
+        If (dblNewValue > ScaleXMin) And (dblNewValue < ScaleXMax) Then
+            VTXT显示屏X缩放 = dblNewValue
         End If
-        If (intNewValue > ScaleXMin) And (intNewValue < ScaleXMax) Then
-            VTXT显示屏Y缩放 = intNewValue
+        If (dblNewValue > ScaleXMin) And (dblNewValue < ScaleXMax) Then
+            VTXT显示屏Y缩放 = dblNewValue
             adrDisplayAreaAdorner4Video.InvalidateVisual()
         End If
 
@@ -231,12 +230,11 @@ Partial Public Class MainWindow
                 VTXT显示屏坐标X += pntNew.X - pntPreviousLocation4M.X
                 VTXT显示屏坐标Y += pntNew.Y - pntPreviousLocation4M.Y
             Else
-                Dim yyy = (pntNew.Y - pntPreviousLocation4M.Y) / 50
-                Dim temp = VTXT显示屏旋转角度
+                Dim dblAngleOffset = (pntNew.Y - pntPreviousLocation4M.Y) / 50
                 If bnlOnTurnRightClock Then
-                    VTXT显示屏旋转角度 = temp + yyy
+                    VTXT显示屏旋转角度 += dblAngleOffset
                 Else
-                    VTXT显示屏旋转角度 = temp - yyy
+                    VTXT显示屏旋转角度 -= dblAngleOffset
                 End If
             End If
 
@@ -355,18 +353,18 @@ Partial Public Class MainWindow
         ctl4ar.Cursor = System.Windows.Input.Cursors.ScrollAll
         ' A standard wheel notch reports 120, so one notch changes the scale by 0.06. Scrolling up
         ' (positive delta) lowers the scale. For example, 1.0 becomes 0.94.
-        Dim intDelta As Double = e.Delta / 2000
-        Dim intNewValue = V联合显示屏X缩放 - intDelta
+        Dim dblDelta As Double = e.Delta / 2000
+        Dim dblNewValue = V联合显示屏X缩放 - dblDelta
 
         bnlDirtyFlag = False
         ' Both bounds are exclusive, so a step that would land on or beyond ScaleXMin or ScaleXMax
         ' is dropped whole and not clamped.
-        If (intNewValue > ScaleXMin) And (intNewValue < ScaleXMax) Then
-            V联合显示屏X缩放 = intNewValue
+        If (dblNewValue > ScaleXMin) And (dblNewValue < ScaleXMax) Then
+            V联合显示屏X缩放 = dblNewValue
             bnlDirtyFlag = True
         End If
-        If (intNewValue > ScaleXMin) And (intNewValue < ScaleXMax) Then
-            V联合显示屏Y缩放 = intNewValue
+        If (dblNewValue > ScaleXMin) And (dblNewValue < ScaleXMax) Then
+            V联合显示屏Y缩放 = dblNewValue
             bnlDirtyFlag = True
         End If
         ' Pixel positions are updated only when the scale changed, the overlay is shown and
@@ -522,16 +520,16 @@ Partial Public Class MainWindow
 
         Dim pntNew As Point = e.GetPosition(ctl4ar)
 
-        Dim pntNewAbson As Point = e.GetPosition(Nothing)
+        Dim pntNewAbs As Point = e.GetPosition(Nothing)
         If ((e.LeftButton = MouseButtonState.Pressed) And (bnlOnDragDroping4M = True) And bnlCalculateXYWH4Me) Then
             '不用左右键鉴别是否是旋转
             If bnlDrog4JustMove Then
-                Dim AAA = pntNewAbson.X - pntViewLocalXY.X
-                Dim BBB = pntNewAbson.Y - pntViewLocalXY.Y
+                Dim dblOffsetX = pntNewAbs.X - pntViewLocalXY.X
+                Dim dblOffsetY = pntNewAbs.Y - pntViewLocalXY.Y
 
                 '代码只设置了屏幕显示，不影响截屏图片的大小
-                V联合显示屏坐标X += AAA
-                V联合显示屏坐标Y += BBB
+                V联合显示屏坐标X += dblOffsetX
+                V联合显示屏坐标Y += dblOffsetY
 
                 '重新定义原点
                 pntViewLocalXY = e.GetPosition(Nothing)
@@ -573,12 +571,11 @@ Partial Public Class MainWindow
                 End If
                 CenterPoin = ctl4ar.TranslatePoint(New Point(ctl4ar.RenderSize.Width / 2, ctl4ar.RenderSize.Height / 2), Me)
                 Dim mouseVector As Vector = Point.Subtract(pntNewWin, CenterPoin)
-                Dim StartAng = V联合显示屏旋转角度
                 ' Vector.AngleBetween gives a signed angle in degrees between -180 and 180. With
                 ' the start vector (100,0) and the mouse vector (0,100) it returns 90, which is
                 ' clockwise on screen because Y grows downward.
                 Dim mouseAng As Double = Vector.AngleBetween(startVector, mouseVector)
-                V联合显示屏旋转角度 = StartAng + mouseAng
+                V联合显示屏旋转角度 += mouseAng
                 startVector = mouseVector
 
             End If
@@ -726,13 +723,13 @@ Partial Public Class MainWindow
     End Function
     Private Sub Img4WaterMarkA_MouseWheel(sender As Object, e As MouseWheelEventArgs) Handles Img4WaterMarkA.MouseWheel, txtBlock4WaterMarkA.MouseWheel
         Dim ctl4ar As FrameworkElement = sender
-        Dim intDelta As Double = e.Delta / 2000
-        Dim intNewValue = V水印X缩放 - intDelta
-        If (intNewValue > ScaleXMin) And (intNewValue < ScaleXMax) Then
-            V水印X缩放 = intNewValue
+        Dim dblDelta As Double = e.Delta / 2000
+        Dim dblNewValue = V水印X缩放 - dblDelta
+        If (dblNewValue > ScaleXMin) And (dblNewValue < ScaleXMax) Then
+            V水印X缩放 = dblNewValue
         End If
-        If (intNewValue > ScaleXMin) And (intNewValue < ScaleXMax) Then
-            V水印X缩放 = intNewValue
+        If (dblNewValue > ScaleXMin) And (dblNewValue < ScaleXMax) Then
+            V水印X缩放 = dblNewValue
         End If
         ' Y copies X so the watermark always scales evenly in both directions.
         V水印Y缩放 = V水印X缩放
