@@ -20,19 +20,19 @@ Partial Public Class MainWindow
 
         '弹出对话框，说明删除的影响。
         If MsgBoxResult.Yes = MsgBox("即将删除当前被选中的帧。（删除帧不影响原文件，只用于挑选帧序列生成gif时的帧）", MsgBoxStyle.YesNo, "删除帧") Then
-            Dim o As List(Of BitmapFrame) = New List(Of BitmapFrame)
+            Dim lstFrames As List(Of BitmapFrame) = New List(Of BitmapFrame)
 
             '将当前帧集合赋值给列表
-            o = TempList4gifframe.ToList()
+            lstFrames = TempList4gifframe.ToList()
 
             '将所选帧从列表中移除。
-            o.RemoveAt(ListBox4GifFlames.SelectedIndex)
+            lstFrames.RemoveAt(ListBox4GifFlames.SelectedIndex)
 
             '列表重新赋值数组，数组成员数量少1
-            ReDim TempList4gifframe(o.Count - 1)
+            ReDim TempList4gifframe(lstFrames.Count - 1)
 
             '将少了一个成员的列表赋值到新的数组
-            TempList4gifframe = o.ToArray
+            TempList4gifframe = lstFrames.ToArray
 
             '重新绑定数据
             ListBox4GifFlames.ItemsSource = TempList4gifframe
@@ -80,7 +80,7 @@ Partial Public Class MainWindow
 
         Dim strImagesDir As String = ""
         Dim objFileShower As New System.Windows.Forms.FolderBrowserDialog()
-        Dim objImageLRLBILRI(-1) As BitmapFrame
+        Dim objImageFrames(-1) As BitmapFrame
 
         objFileShower.ShowNewFolderButton = False
         objFileShower.SelectedPath = getTableData("SystemConfigTable", "输出目录", "数值")
@@ -104,7 +104,7 @@ Partial Public Class MainWindow
             lstFileInfo = objDir.GetFiles("*.*", SearchOption.TopDirectoryOnly).Where(Function(FileT) FileT.Extension.ToLower = ".jpg" Or FileT.Extension.ToLower = ".jpeg" Or FileT.Extension.ToLower = ".bmp" Or FileT.Extension.ToLower = ".ico" Or FileT.Extension.ToLower = ".gif" Or FileT.Extension.ToLower = ".png" Or FileT.Extension.ToLower = ".tif").ToList()
             lngCnt = objDir.GetFiles("*.*", SearchOption.TopDirectoryOnly).Where(Function(FileT) FileT.Extension.ToLower = ".jpg" Or FileT.Extension.ToLower = ".jpeg" Or FileT.Extension.ToLower = ".bmp" Or FileT.Extension.ToLower = ".ico" Or FileT.Extension.ToLower = ".gif" Or FileT.Extension.ToLower = ".png" Or FileT.Extension.ToLower = ".tif").Count() - 1
 
-            ReDim objImageLRLBILRI(lngCnt)
+            ReDim objImageFrames(lngCnt)
 
             For intIdx As Integer = 0 To lngCnt
 
@@ -129,12 +129,12 @@ Partial Public Class MainWindow
                 ' first frame of each file is kept, so an animated gif adds just one frame.
                 Dim objFrameNeedAlign As BitmapFrame = BitmapFrame.Create(New TransformedBitmap(objImageDecoder.Frames.FirstOrDefault(), New ScaleTransform(lngAimW / objImageDecoder.Frames.FirstOrDefault().Width, lngAimH / objImageDecoder.Frames.FirstOrDefault().Height)))
 
-                objImageLRLBILRI(intIdx) = objFrameNeedAlign
+                objImageFrames(intIdx) = objFrameNeedAlign
             Next
 
             ' A new array means a new ItemsSource, so the list is rebound below.
-            ReDim TempList4gifframe(objImageLRLBILRI.Count - 1)
-            TempList4gifframe = objImageLRLBILRI
+            ReDim TempList4gifframe(objImageFrames.Count - 1)
+            TempList4gifframe = objImageFrames
 
             ListBox4GifFlames.ItemsSource = TempList4gifframe
         End If
