@@ -323,12 +323,12 @@ Partial Public Class MainWindow
             Exit Sub
         End If
 
-        Dim btnObj As FrameworkElement = sender
-        Dim PosX As Point = e.GetPosition(btnObj)
+        Dim feSender As FrameworkElement = sender
+        Dim pntClick As Point = e.GetPosition(feSender)
 
         ' Example: a width of 1920 gives 960. A click exactly at X 960 does nothing.
-        Dim W3th As Integer = Me.Width / 2
-        If (PosX.X < W3th) Then
+        Dim intHalfWidth As Integer = Me.Width / 2
+        If (pntClick.X < intHalfWidth) Then
             If e.ClickCount = 2 Then
                 showDebug("点两下左边")
                 Exit Sub
@@ -337,7 +337,7 @@ Partial Public Class MainWindow
             Action4PreFileInFileList()
             Exit Sub
 
-        ElseIf PosX.X > W3th Then
+        ElseIf pntClick.X > intHalfWidth Then
 
             If e.ClickCount = 2 Then
                 showDebug("点两下右边")
@@ -621,8 +621,7 @@ Partial Public Class MainWindow
 
         ' Both task list paths must exist in the config document, because SelectSingleNode gives
         ' Nothing otherwise and the casts and ChildNodes calls that follow depend on them.
-        Dim TaskRunningList = XmlDoc4UserConfig.DocumentElement.SelectSingleNode("/AppUserConofig/MainWinUI/TaskManagerBar/TaskRunningList")
-        Dim xeTaskRunningList As XmlElement = TaskRunningList
+        Dim xeTaskRunningList As XmlElement = XmlDoc4UserConfig.DocumentElement.SelectSingleNode("/AppUserConofig/MainWinUI/TaskManagerBar/TaskRunningList")
 
         If xeTaskRunningList.ChildNodes.Count = 0 Then
             '这是大网事故的处理：
@@ -635,19 +634,18 @@ Partial Public Class MainWindow
             TaskNow.SetAttribute("Status", "Done")
             TaskNow.SetAttribute("Progress", "100")
 
-            Dim TaskDongList = XmlDoc4UserConfig.DocumentElement.SelectSingleNode("/AppUserConofig/MainWinUI/TaskManagerBar/TaskDoneList")
-            Dim xeTaskDongList As XmlElement = TaskDongList
+            Dim xeTaskDoneList As XmlElement = XmlDoc4UserConfig.DocumentElement.SelectSingleNode("/AppUserConofig/MainWinUI/TaskManagerBar/TaskDoneList")
             '加入到任务完成列表当中
-            xeTaskDongList.PrependChild(TaskNow)
+            xeTaskDoneList.PrependChild(TaskNow)
 
-            Dim intAllowedTaskCount As Integer = CInt(xeTaskDongList.GetAttribute("MaxTaskNumber"))
+            Dim intAllowedTaskCount As Integer = CInt(xeTaskDoneList.GetAttribute("MaxTaskNumber"))
             ' Trims while the done list is over MaxTaskNumber, dropping the last child, the
             ' oldest. Example: MaxTaskNumber 5, the sixth prepend gives 6 children, and
             ' one is removed. MaxTaskNumber must be numeric, because CInt throws on a non-numeric
             ' attribute.
-            While xeTaskDongList.ChildNodes.Count > intAllowedTaskCount AndAlso xeTaskDongList.HasChildNodes
-                Dim xeTheLaster As XmlElement = xeTaskDongList.LastChild
-                xeTaskDongList.RemoveChild(xeTheLaster)
+            While xeTaskDoneList.ChildNodes.Count > intAllowedTaskCount AndAlso xeTaskDoneList.HasChildNodes
+                Dim xeLastTask As XmlElement = xeTaskDoneList.LastChild
+                xeTaskDoneList.RemoveChild(xeLastTask)
             End While
         End If
 
