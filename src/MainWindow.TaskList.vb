@@ -345,8 +345,8 @@ Partial Public Class MainWindow
             showDebug(ex.ToString)
             Return
         End Try
-        Dim TheX_childd As Point
-        TheX_childd = Sld4UDAVPlayTime.TranslatePoint(New Point(0, 0), Me)
+        Dim pntSliderOrigin As Point
+        pntSliderOrigin = Sld4UDAVPlayTime.TranslatePoint(New Point(0, 0), Me)
 
         ' The preview is shown only if the first thumbnail sheet exists. Videos without a
         ' ThumbnailD folder get no hover preview.
@@ -354,7 +354,7 @@ Partial Public Class MainWindow
 
         Else
             ' Places the preview 50 pixels above the slider's top edge, in window coordinates.
-            Me.V预览窗坐标Y = TheX_childd.Y - 50
+            Me.V预览窗坐标Y = pntSliderOrigin.Y - 50
             Try
                 ' Slider units per pixel of slider width. MouseMove multiplies the pointer's x by
                 ' this ratio, so it must be set here before any move is handled.
@@ -377,15 +377,15 @@ Partial Public Class MainWindow
         ' Each thumbnail sheet covers 240 slider units, so the sheet number is the 240-unit block
         ' the pointer falls in, counted from 1 and padded to six digits. For example, TheX = 500
         ' gives 500 \ 240 = 2 and the file _SecFrame000003.jpg.
-        Dim ThePerMinute As Integer = TheX \ 240
-        Dim ThePerMinuteR As String = $"{ThePerMinute + 1:D6}"
-        Dim ThePerSecendR_FN As String = $"_SecFrame{ThePerMinuteR}.jpg"
+        Dim intSheetIndex As Integer = TheX \ 240
+        Dim strSheetNumber As String = $"{intSheetIndex + 1:D6}"
+        Dim strSheetFileSuffix As String = $"_SecFrame{strSheetNumber}.jpg"
         ' The offset inside the sheet picks one cell. With TheX = 500 this is 500 Mod 240 = 20.
-        Dim ThePerSecend As Integer = TheX Mod 240
-        Dim FileX, FileY As Integer
+        Dim intCellOffset As Integer = TheX Mod 240
+        Dim intRow, intColumn As Integer
         Dim TheFilesName As String
         Try
-            TheFilesName = $"{Path.GetDirectoryName(TheFileNow.strOriginFilePath)}\ThumbnailD\{Path.GetFileNameWithoutExtension(TheFileNow.strOriginFilePath)}{ThePerSecendR_FN}"
+            TheFilesName = $"{Path.GetDirectoryName(TheFileNow.strOriginFilePath)}\ThumbnailD\{Path.GetFileNameWithoutExtension(TheFileNow.strOriginFilePath)}{strSheetFileSuffix}"
         Catch ex As Exception
             showDebug(ex.ToString)
             Return
@@ -396,17 +396,17 @@ Partial Public Class MainWindow
         Else
             ' A sheet is laid out as 4 rows of 60 cells. Row is offset \ 60 and column is offset
             ' Mod 60, so offset 20 gives row 0, column 20.
-            FileX = ThePerSecend \ 60
-            FileY = ThePerSecend Mod 60
+            intRow = intCellOffset \ 60
+            intColumn = intCellOffset Mod 60
             '这里需要计算x
             Me.V预览窗坐标X = TheX_parent.X - 40
             ' The Viewbox is in relative units. X is column/60 and Y is row/4; the width 0.016 is
             ' close to one column (1/60) and the height is one row (1/4). Offset 20 gives
             ' Rect(0.333, 0, 0.016, 0.25).
-            ImgBrush4VideoProviewPort.Viewbox = New Rect(FileY / 60, FileX / 4, 0.016, 1 / 4)
+            ImgBrush4VideoProviewPort.Viewbox = New Rect(intColumn / 60, intRow / 4, 0.016, 1 / 4)
             showDebug($"V预览窗背景图={Me.V预览窗背景图路径}")
             showDebug($"V预览窗ViewBox={ImgBrush4VideoProviewPort.Viewbox.ToString}")
-            showDebug($"行={FileX}  列={FileY}")
+            showDebug($"行={intRow}  列={intColumn}")
         End If
 
 
