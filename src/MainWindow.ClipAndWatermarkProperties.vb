@@ -594,7 +594,7 @@ Partial Public Class MainWindow
                 V水印W = value * Me.Img4WaterMarkA.ActualWidth
             End If
             If bnlCalculateXYWH4Me Then
-                V水印FontSize = Math.Round(value * 24, 3)
+                V水印FontSize = Math.Round(value * glbFontSize4WaterMark, 3)
             End If
         End Set
     End Property

@@ -59,13 +59,13 @@ Partial Public Class MainWindow
         ' XmlElement.RemoveAll drops attributes as well as children, so MaxTaskNumber has to be
         ' written again on each list.
         xmlTaskList.RemoveAll()
-        xmlTaskList.SetAttribute("MaxTaskNumber", "10")
+        xmlTaskList.SetAttribute("MaxTaskNumber", glob任务栏DefaultMaxTaskNumber)
         Dim xmlTaskRunningList = DirectCast(XmlDoc4UserConfig.DocumentElement.SelectSingleNode("/AppUserConofig/MainWinUI/TaskManagerBar/TaskRunningList"), Xml.XmlElement)
         xmlTaskRunningList.RemoveAll()
-        xmlTaskRunningList.SetAttribute("MaxTaskNumber", "5")
+        xmlTaskRunningList.SetAttribute("MaxTaskNumber", glob任务栏DefaultMaxOtherTaskNumber)
         Dim xmlTaskDoneList = DirectCast(XmlDoc4UserConfig.DocumentElement.SelectSingleNode("/AppUserConofig/MainWinUI/TaskManagerBar/TaskDoneList"), Xml.XmlElement)
         xmlTaskDoneList.RemoveAll()
-        xmlTaskDoneList.SetAttribute("MaxTaskNumber", "5")
+        xmlTaskDoneList.SetAttribute("MaxTaskNumber", glob任务栏DefaultMaxOtherTaskNumber)
     End Sub
 #End Region
 

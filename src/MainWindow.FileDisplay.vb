@@ -918,14 +918,14 @@ Partial Public Class MainWindow
 
         If tglBtn4ShowOneFrame.IsChecked Then
 
-            TabCtr4UnionView.SelectedIndex = 7
+            TabCtr4UnionView.SelectedIndex = EnumTDisplayScreenIndex.TGifFrame
 
 
             ListBox4GifFlames.SelectedIndex = 0
 
         Else
 
-            TabCtr4UnionView.SelectedIndex = 1
+            TabCtr4UnionView.SelectedIndex = EnumTDisplayScreenIndex.TIMG4Pic
 
         End If
     End Sub

@@ -106,7 +106,7 @@ Partial Public Class MainWindow
         End If
         ' Only type 0 needs a font family; a blank one falls back to the default before the
         ' command is built.
-        If V水印类型 = 0 AndAlso String.IsNullOrWhiteSpace(V水印Family4Text) Then
+        If V水印类型 = Enum4WaterMarkType.IWaterMark4Text AndAlso String.IsNullOrWhiteSpace(V水印Family4Text) Then
             V水印Family4Text = 默认文字水印字体
         End If
         ' Both origins are taken in window coordinates, so their difference is the board's offset
