@@ -1022,7 +1022,7 @@ Partial Public Class MainWindow
         MEAVPlayNow = sender
         Dim DeltaFloat As Double
         Dim NewScale As Double
-        DeltaFloat = CDbl(e.Delta / 2000)
+        DeltaFloat = e.Delta / 2000
         NewScale = VAV显示屏X缩放 - DeltaFloat
         handler4video.Flag4ShowMode = 3
         If (NewScale > ScaleXMin) And (NewScale < ScaleXMax) Then
@@ -1095,7 +1095,7 @@ Partial Public Class MainWindow
                 Dim AngleOffset As Double
                 ' Each 50 pixels of vertical drag changes the angle by 1, e.g. 100 pixels down
                 ' gives 2. A left-zone press subtracts it and a right-zone press adds it.
-                AngleOffset = CDbl((CurrentlyLocation.Y - pntPreviousLocation4M.Y) / 50)
+                AngleOffset = (CurrentlyLocation.Y - pntPreviousLocation4M.Y) / 50
                 If bnlOnTurnRightClock Then
                     VAV显示屏旋转角度 = VAV显示屏旋转角度 + AngleOffset
                 Else
@@ -1126,7 +1126,7 @@ Partial Public Class MainWindow
         Me4sub = sender
         Dim DeltaFloat As Double
         Dim NewScale As Double
-        DeltaFloat = CDbl(e.Delta / 2000)
+        DeltaFloat = e.Delta / 2000
         NewScale = V副屏X缩放 - DeltaFloat
         If (NewScale > ScaleXMin) And (NewScale < ScaleXMax) Then
             V副屏X缩放 = NewScale

@@ -736,7 +736,7 @@ Partial Public Class MainWindow
         Dim i As Integer = 0
         Dim num As Byte = 128
         Dim by As Byte
-        Dim endByte As Integer = False
+        Dim endByte As Integer = 0
         Dim hasChar As Boolean = True
 #Disable Warning BC42016 ' 从类型“Integer”到类型“Byte”的转换是隐式的。
         For i = 0 To ActNumber - 1

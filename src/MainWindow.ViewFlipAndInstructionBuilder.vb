@@ -470,7 +470,7 @@ Partial Public Class MainWindow
                 Dim TBBuffer As ToolBar = Nothing
                 TBBuffer = New ToolBar()
                 TBBuffer.Header = strBuffer(idx)
-                TBBuffer.IsOverflowOpen = CBool("False")
+                TBBuffer.IsOverflowOpen = False
                 TBBuffer.Margin = New Thickness(6)
                 ' BandIndex holds the word's position. RebulidInstructionDescribe puts the words
                 ' back in order by this value, not by their order in the tray.
@@ -605,7 +605,7 @@ Partial Public Class MainWindow
         ' The new word takes the current toolbar count as its BandIndex, so it is joined last.
         Dim BandIndex4ThisOne As Int32 = Me.TBTray4InstructionBuilding.ToolBars.Count
         TBBuffer.Header = newWord
-        TBBuffer.IsOverflowOpen = CBool("False")
+        TBBuffer.IsOverflowOpen = False
         TBBuffer.Margin = New Thickness(6)
         TBBuffer.BandIndex = BandIndex4ThisOne
         TBBuffer.ContextMenu = Me.Resources("ContextMenu4WordOPInIns")

@@ -43,7 +43,7 @@ Partial Public Class MainWindow
                     WordsBox = Nothing
                     WordsBox = New ToolBar
                     WordsBox.Header = strWords(nI)
-                    WordsBox.IsOverflowOpen = "False"
+                    WordsBox.IsOverflowOpen = False
                     WordsBox.Margin = New Thickness(6)
                     ' BandIndex records each block's position; RebulidWordDescribe orders the
                     ' words by BandIndex, not by collection order.
@@ -85,7 +85,7 @@ Partial Public Class MainWindow
         ' Using the current count as BandIndex puts the new block after all existing ones.
         Dim nIndex As Integer = Me.TBTray4WordBuilding.ToolBars.Count
         WordBox.Header = strJustASelectedCommOP
-        WordBox.IsOverflowOpen = "False"
+        WordBox.IsOverflowOpen = False
         WordBox.Margin = New Thickness(6)
         WordBox.BandIndex = nIndex
         WordBox.ContextMenu = CType(Me.Resources("ContextMenu4CommOPInWord"), System.Windows.Controls.ContextMenu)

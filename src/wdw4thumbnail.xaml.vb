@@ -464,9 +464,9 @@ Public Class Wdw4thumbnail
             ' Width comes from the window and height from the rendered video, at 96 DPI. The
             ' result is PNG-encoded whatever the file extension.
             Dim renderTargetBitmap = New System.Windows.Media.Imaging.RenderTargetBitmap(CInt(Me.ActualWidth), CInt(ME4VideoThumb.RenderSize.Height), 96.0, 96.0, System.Windows.Media.PixelFormats.[Default])
-            renderTargetBitmap.Render(CType(ME4VideoThumb, Windows.Media.Visual))
+            renderTargetBitmap.Render(ME4VideoThumb)
             Dim pngImage = New System.Windows.Media.Imaging.PngBitmapEncoder()
-            pngImage.Frames.Add(System.Windows.Media.Imaging.BitmapFrame.Create(CType(renderTargetBitmap, System.Windows.Media.Imaging.BitmapSource)))
+            pngImage.Frames.Add(System.Windows.Media.Imaging.BitmapFrame.Create(renderTargetBitmap))
 
             Dim fs As System.IO.FileStream
             fs = System.IO.File.Open(strJpegFileName, System.IO.FileMode.Create)
