@@ -235,7 +235,7 @@ Partial Public Class MainWindow
                 Dim bnlparseIsGIF As Boolean '这里的gif可能当作普通的图片来处理 只要当作第一张图片来显示即可，动图显示不正常就不必显示gif的每一帧。
                 '
                 If mInt4FrameCounts > 1 And ".jpg" = str当前文件扩展名 Or
-                mInt4FrameCounts > 1 And ".jepg" = str当前文件扩展名 Then
+                mInt4FrameCounts > 1 And ".jpeg" = str当前文件扩展名 Then
                     bnlparseIsGIF = True
                     If VCFrameViewIsChecked Then
                         oneItem.FEnumFileShowType = EnumTDisplayScreenIndex.TGifFrame

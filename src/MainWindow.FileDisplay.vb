@@ -586,8 +586,8 @@ Partial Public Class MainWindow
                 Dim intFrameYesOrNo As Integer = gifDecoder.Frames.Count
                 V当前图片文件帧数 = intFrameYesOrNo
                 ' And binds tighter than Or, so this reads: GIF type, or a multi-frame file whose
-                ' extension is ".jpg", or a multi-frame file whose extension is ".jepg".
-                If EnumTFileType.TGif = eFileType Or (intFrameYesOrNo > 1) And V当前文件扩展名 = ".jpg" Or (intFrameYesOrNo > 1) And V当前文件扩展名 = ".jepg" Then
+                ' extension is ".jpg", or a multi-frame file whose extension is ".jpeg".
+                If EnumTFileType.TGif = eFileType Or (intFrameYesOrNo > 1) And V当前文件扩展名 = ".jpg" Or (intFrameYesOrNo > 1) And V当前文件扩展名 = ".jpeg" Then
 
                     V当前文件是GIF = True
                     V当前文件联合显示屏显示索引 = EnumTDisplayScreenIndex.TME4AV

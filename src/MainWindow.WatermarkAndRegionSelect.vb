@@ -35,7 +35,7 @@ Partial Public Class MainWindow
             Try
                 '获取选中图片的全路径或者相对路径
                 V水印ImageLogoPath = openFileDlg.FileName
-                '  获取ffpmeg用的路径
+                '  获取ffmpeg用的路径
                 V水印FFImageLogoPath = V水印ImageLogoPath.Replace("\", "\\").Replace(":", "\:")
             Catch ex As Exception
                 MsgBox(ex.Message)
