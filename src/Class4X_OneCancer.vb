@@ -54,18 +54,18 @@ Public Class Class4X_OneCancer
     ''' </summary>
     Public Function SerializeListOfString2String(strListValue As List(Of String)) As String
         '该方法把字符串列表序列化后放回数据库表。
-        Dim strSeperator = ""
+        Dim strJoined = ""
         Dim strReadyToSer = ""
         ' CShort caps the list at 32767 items; a longer list throws OverflowException here.
         Dim Count = CShort(strListValue.Count)
         If Count = 0 Then
             strReadyToSer = ""  '给一个空字符串表示它原本是一个空列表。
         Else
-            strSeperator = strListValue(0)
+            strJoined = strListValue(0)
             For i = 1 To Count - 1
-                strSeperator = strSeperator & "/" & strListValue(i)
+                strJoined = strJoined & "/" & strListValue(i)
             Next
-            strReadyToSer = strSeperator
+            strReadyToSer = strJoined
         End If
         Return strReadyToSer
     End Function
@@ -77,10 +77,10 @@ Public Class Class4X_OneCancer
     ''' </summary>
     Public Function UnSerializeSting2ListOfString(strValue As String, ByRef strListReturn As List(Of String)) As List(Of String)
         '从数据库表的自定义属性中得到列表值域，反序列化后返回字符串列表
-        Dim list4Seperator As String() = CStr(strValue).Split("/")
+        Dim strItems As String() = strValue.Split("/")
         If strListReturn Is Nothing Then strListReturn = New List(Of String)
         strListReturn.Clear()
-        strListReturn.AddRange(list4Seperator)
+        strListReturn.AddRange(strItems)
         Return strListReturn
     End Function
 
@@ -293,8 +293,8 @@ Public Class Class4X_OneCancer
         Get
             ' The link lists live in the table's ExtendedProperties, not in the settings rows, so
             ' they stay with this DataTable object.
-            Dim strSerSeperator = CStr(参数属性表.ExtendedProperties("上级"))
-            Return UnSerializeSting2ListOfString(strSerSeperator, myMasterList)
+            Dim strSerialized = CStr(参数属性表.ExtendedProperties("上级"))
+            Return UnSerializeSting2ListOfString(strSerialized, myMasterList)
         End Get
         Set(ByVal value As List(Of String))
             Dim S = SerializeListOfString2String(value)
@@ -307,8 +307,8 @@ Public Class Class4X_OneCancer
 
     Public Property SlaverList() As List(Of String) Implements IOneCancer.SlaverList
         Get
-            Dim strSerSeperator = CStr(参数属性表.ExtendedProperties("下级"))
-            Return UnSerializeSting2ListOfString(strSerSeperator, mySlaverList)
+            Dim strSerialized = CStr(参数属性表.ExtendedProperties("下级"))
+            Return UnSerializeSting2ListOfString(strSerialized, mySlaverList)
         End Get
         Set(ByVal value As List(Of String))
             Dim S = SerializeListOfString2String(value)
@@ -319,8 +319,8 @@ Public Class Class4X_OneCancer
 
     Public Property 同事List() As List(Of String) Implements IOneCancer.同事List
         Get
-            Dim strSerSeperator = CStr(参数属性表.ExtendedProperties("同事"))
-            Return UnSerializeSting2ListOfString(strSerSeperator, my同事List)
+            Dim strSerialized = CStr(参数属性表.ExtendedProperties("同事"))
+            Return UnSerializeSting2ListOfString(strSerialized, my同事List)
         End Get
         Set(ByVal value As List(Of String))
             Dim S = SerializeListOfString2String(value)
@@ -331,8 +331,8 @@ Public Class Class4X_OneCancer
 
     Public Property UIStyle4Status() As List(Of String) Implements IOneCancer.UIStyle4Status
         Get
-            Dim strSerSeperator = CStr(参数属性表.ExtendedProperties("UIStyleName4Status"))
-            Return UnSerializeSting2ListOfString(strSerSeperator, myUIStyle4Status)
+            Dim strSerialized = CStr(参数属性表.ExtendedProperties("UIStyleName4Status"))
+            Return UnSerializeSting2ListOfString(strSerialized, myUIStyle4Status)
         End Get
         Set(ByVal value As List(Of String))
             Dim S = SerializeListOfString2String(value)

@@ -471,14 +471,14 @@ Public Class strParameterTableName2InsTBLDataViewConverter
         If (value Is Nothing) Or (value Is DBNull.Value) Then
             Return Nothing
         Else
-            Dim StrLocalizeTableName As String = value
-            Dim resStr As String = ""
+            Dim StrParTableName As String = value
+            Dim str指令表名 As String = ""
             Dim RetDataView As DataView = Nothing
             Try
                 ' Two lookups happen here. The bound value is first passed through getTableData,
                 ' and its result is the table name used in DSSystem.
-                resStr = getTableData(StrLocalizeTableName, "指令表名", "数值")
-                RetDataView = DSSystem.Tables(resStr).DefaultView
+                str指令表名 = getTableData(StrParTableName, "指令表名", "数值")
+                RetDataView = DSSystem.Tables(str指令表名).DefaultView
             Catch ex As Exception
                 MsgBox("")
             End Try
@@ -499,14 +499,14 @@ Public Class strParameterTableName2WDSTBLDataViewConverter
         If (value Is Nothing) Or (value Is DBNull.Value) Then
             Return Nothing
         Else
-            Dim StrLocalizeTableName As String = value
-            Dim resStr As String = ""
+            Dim StrParTableName As String = value
+            Dim str词汇表名 As String = ""
             Dim RetDataView As DataView = Nothing
             Try
                 ' Same two-step lookup as the instruction-table converter, but with a different
                 ' column name passed to getTableData.
-                resStr = getTableData(StrLocalizeTableName, "词汇表名", "数值")
-                RetDataView = DSSystem.Tables(resStr).DefaultView
+                str词汇表名 = getTableData(StrParTableName, "词汇表名", "数值")
+                RetDataView = DSSystem.Tables(str词汇表名).DefaultView
             Catch ex As Exception
                 MsgBox("")
             End Try
@@ -627,11 +627,11 @@ Public Class dblFileSize2StringConverter
         Dim Units As String() = New String(5) {"B", "KB", "MB", "GB", "TB", "PB"}
         Dim i As Int32 = 0
         Dim _base As Double = 1024.0
-        Dim bites As Double = CDbl(value)
+        Dim dblBytes As Double = CDbl(value)
         ' Units grow by 1024, not 1000. The loop stops as soon as the value drops below one unit
         ' step.
-        While bites >= _base
-            bites /= _base
+        While dblBytes >= _base
+            dblBytes /= _base
             i += 1
         End While
         ' Repeated division by 1024 picks the unit. For example, 1536 becomes 1.5 with i = 1 and
@@ -639,7 +639,7 @@ Public Class dblFileSize2StringConverter
         ' bytes as " [1023 B]". The "0.##" pattern keeps at most two decimals and drops trailing
         ' zeros. It formats with the current culture, so the decimal separator follows the thread
         ' culture.
-        Return String.Format(" [{0:0.##}", bites) + " " + Units(i) + "]"
+        Return String.Format(" [{0:0.##}", dblBytes) + " " + Units(i) + "]"
     End Function
 
     Public Function ConvertBack(value As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements IValueConverter.ConvertBack
