@@ -52,20 +52,20 @@ Partial Public Class ClsExeSerialPort
     ''' <remarks></remarks>
     Function SerializeListOfString2String(ByVal strListValue As List(Of String)) As String
         ' An empty list gives ""; ["A","B","C"] gives "A|B|C".
-        Dim strVAlue As String = ""
+        Dim strJoined As String = ""
         Dim strReturn As String = ""
         ' The count is held in an Int16, so a list with more than 32767 items throws
         ' OverflowException here.
-        Dim strNum As Int16 = strListValue.Count
-        Select Case strNum
+        Dim intCount As Int16 = strListValue.Count
+        Select Case intCount
             Case 0
                 strReturn = ""
             Case Else
-                strVAlue = strListValue.Item(0)
-                For i As Integer = 1 To strNum - 1
-                    strVAlue = strVAlue & ChrSerializeSplitter & strListValue.Item(i)
+                strJoined = strListValue.Item(0)
+                For i As Integer = 1 To intCount - 1
+                    strJoined = strJoined & ChrSerializeSplitter & strListValue.Item(i)
                 Next
-                strReturn = strVAlue
+                strReturn = strJoined
         End Select
         Return strReturn
     End Function
@@ -224,10 +224,10 @@ Partial Public Class ClsExeSerialPort
         Dim T_ErrorString As String = getTableData(str参数属性表名, "异常", "数值") & "|"
         ' The match is the whole code between two '|', so a longer code that starts alike stays.
         ' Every occurrence is removed, so an exception added twice is removed in one call.
-        Dim RexString As String = "|" & TheException & "|"
-        If T_ErrorString.Contains(RexString) Then
-            Do While T_ErrorString.Contains(RexString)
-                T_ErrorString = T_ErrorString.Replace(RexString, "|")
+        Dim strString2Remove As String = "|" & TheException & "|"
+        If T_ErrorString.Contains(strString2Remove) Then
+            Do While T_ErrorString.Contains(strString2Remove)
+                T_ErrorString = T_ErrorString.Replace(strString2Remove, "|")
             Loop
             T_ErrorString = T_ErrorString.Substring(0, T_ErrorString.Length - 1)
             setTableData(str参数属性表名, "异常", "数值", T_ErrorString)
@@ -245,13 +245,13 @@ Partial Public Class ClsExeSerialPort
     ''' <remarks></remarks>
     Property PowerOnOff As Boolean Implements IOneCancer.PowerOnOff
         Get
-            Dim RT_bnl上电 As String = getTableData(str参数属性表名, "PowerOnOff", "数值")
+            Dim RT_str上电 As String = getTableData(str参数属性表名, "PowerOnOff", "数值")
             ' The empty default row reads as powered off. Any other value must parse as "True" or
             ' "False", or Boolean.Parse throws.
-            If RT_bnl上电 = "" Then
+            If RT_str上电 = "" Then
                 Return False
             Else
-                Return Boolean.Parse(RT_bnl上电)
+                Return Boolean.Parse(RT_str上电)
             End If
         End Get
         Set(value As Boolean)

@@ -124,7 +124,7 @@ Public Class Wdw4thumbnail
     End Property
 
     Dim MediaFilesList As List(Of FileInfo) = Nothing
-    Dim intFileListCount As Integer = 0
+    Dim intFileListIndex As Integer = 0
 
 
     Private Sub creatFileList4play(文件uri As Uri)
@@ -138,10 +138,10 @@ Public Class Wdw4thumbnail
                      Where (FileT.Extension.ToLower = ".mp3") Or (FileT.Extension.ToLower = ".wav")).ToList
         MediaFilesList = FilesList
         ' If the given file isn't in the list, for example because of another extension,
-        ' intFileListCount keeps its previous value.
+        ' intFileListIndex keeps its previous value.
         For i As Integer = 0 To MediaFilesList.Count - 1
             If 文件uri.OriginalString.ToLower = MediaFilesList(i).FullName.ToLower Then
-                intFileListCount = i
+                intFileListIndex = i
                 Exit For
             End If
         Next
@@ -152,7 +152,7 @@ Public Class Wdw4thumbnail
 
         ' Overrides the index of the named file so that NextOne's increment starts playback at
         ' index 0, the first file in the folder.
-        intFileListCount = -1
+        intFileListIndex = -1
         NextOne()
     End Sub
 
@@ -181,12 +181,12 @@ Public Class Wdw4thumbnail
             Exit Sub
         End If
         ' Wraps from the last file back to the first.
-        If MediaFilesList.Count - 1 = intFileListCount Then
-            intFileListCount = 0
+        If MediaFilesList.Count - 1 = intFileListIndex Then
+            intFileListIndex = 0
         Else
-            intFileListCount = intFileListCount + 1
+            intFileListIndex = intFileListIndex + 1
         End If
-        strFileName = MediaFilesList(intFileListCount).FullName
+        strFileName = MediaFilesList(intFileListIndex).FullName
 
         ME4VideoThumb.Stop()
         ME4VideoThumb.Source = New Uri(strFileName)
@@ -220,7 +220,7 @@ Public Class Wdw4thumbnail
         Else
             ' CInt rounds, so Rnd gives 0..Count-1, and NextOne then advances one step with wrap.
             ' With 5 files and Rnd 0.6, CInt(2.4) is 2 and the file at index 3 plays.
-            intFileListCount = CInt(Rnd() * (MediaFilesList.Count - 1))
+            intFileListIndex = CInt(Rnd() * (MediaFilesList.Count - 1))
             NextOne()
         End If
 
@@ -456,11 +456,11 @@ Public Class Wdw4thumbnail
 
     Private Sub DoCaptureThumbnail()
         Dim MediaFileFullPath As String = 视频文件uri.OriginalString
-        Dim strJpegFileName As String
-        strJpegFileName = 输出文件全路径
+        Dim strPngFileName As String
+        strPngFileName = 输出文件全路径
 
         ' An existing output file is never overwritten, yet the tick handler still reports "DONE".
-        If System.IO.File.Exists(strJpegFileName) = False Then
+        If System.IO.File.Exists(strPngFileName) = False Then
             ' Width comes from the window and height from the rendered video, at 96 DPI. The
             ' result is PNG-encoded whatever the file extension.
             Dim renderTargetBitmap = New System.Windows.Media.Imaging.RenderTargetBitmap(CInt(Me.ActualWidth), CInt(ME4VideoThumb.RenderSize.Height), 96.0, 96.0, System.Windows.Media.PixelFormats.[Default])
@@ -469,7 +469,7 @@ Public Class Wdw4thumbnail
             pngImage.Frames.Add(System.Windows.Media.Imaging.BitmapFrame.Create(renderTargetBitmap))
 
             Dim fs As System.IO.FileStream
-            fs = System.IO.File.Open(strJpegFileName, System.IO.FileMode.Create)
+            fs = System.IO.File.Open(strPngFileName, System.IO.FileMode.Create)
             pngImage.Save(fs)
             fs.Close()
             fs.Dispose()
@@ -477,7 +477,7 @@ Public Class Wdw4thumbnail
 
             If 隐藏属性 Then
                 ' Uses the same flag that sizes the window from 宽 and 高.
-                File.SetAttributes(strJpegFileName, FileAttributes.Hidden)
+                File.SetAttributes(strPngFileName, FileAttributes.Hidden)
             End If
 
         End If
