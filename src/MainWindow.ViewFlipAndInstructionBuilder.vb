@@ -311,21 +311,21 @@ Partial Public Class MainWindow
             '更新截取屏宽高像素对WPF控件元素的绑定 截取屏Width And 截取屏Height，一模一样的数了要绑定。让WPF结合XAML自己完成计算和关联。
         End If
         ' The command text, note and output path come from the section's executor. The task is
-        ' then queued with state "0".
+        ' then queued with "0" total frames.
         Dim ObjOperation As ClsExeCMDOne = OneCancer(strSectionName)
 
         Dim strFinalCMD = ObjOperation.Get指令的通用表达式(strInstructName)
         Dim strNote = ObjOperation.Get指令的备注(strInstructName)
         Dim strOutputPath = ObjOperation.输出文件全路径
 
-        Dim strState = "0"
+        Dim strTotalFrames = "0"
         '找出原始文件的信息
         Dim XMLElmtItemBuffer As XmlElement = MakeUpATaskItemXMLNode(Path.GetFileName(TheFileNow.strOriginFilePath),
                                                                      strOutputPath,
                                                                      strNote,
                                                                      strFinalCMD,
                                                                      strSectionName,
-                                                                     strState)
+                                                                     strTotalFrames)
         AskTaskCrab2TakeANewMission(XMLElmtItemBuffer)
 
     End Sub
@@ -429,7 +429,7 @@ Partial Public Class MainWindow
                 Dim strFinalCMD = ObjOperation.Get指令的通用表达式(strInstructName)
                 Dim strNote = ObjOperation.Get指令的备注(strInstructName)
                 Dim strOutputPath = ObjOperation.输出文件全路径
-                Dim strState = "0"
+                Dim strTotalFrames = "0"
 
                 '找出原始文件的信息
                 Dim XMLElmtItemBuffer As XmlElement = MakeUpATaskItemXMLNode(Path.GetFileName(TheFileNow.strOriginFilePath),
@@ -437,7 +437,7 @@ Partial Public Class MainWindow
                                                                                  strNote,
                                                                                  strFinalCMD,
                                                                                  strSectionName,
-                                                                                 strState)
+                                                                                 strTotalFrames)
                 AskTaskCrab2TakeANewMission(XMLElmtItemBuffer)
             Case Else
         End Select

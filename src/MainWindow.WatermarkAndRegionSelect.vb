@@ -94,9 +94,9 @@ Partial Public Class MainWindow
         Dim xmlANewTaskDataNode As System.Xml.XmlElement
         ' Every enqueue handler in this file uses this same tool key and differs only in the task
         ' name passed below.
-        Dim strInputTool4TakeSShot As String = "Device_5kh1edgq"
+        Dim strWorkerID As String = "Device_5kh1edgq"
         '  指令的类型（接口）是按用户指令修改的。
-        Dim strInputTask4TakeSShot As String = V水印类型.ToString
+        Dim strInstructionName As String = V水印类型.ToString
         '   下面要处理一个指令到任务列表
         If Not System.IO.Directory.Exists(V截取屏SaveTo) Then
             MsgBox("文件处理后的存储目录不存在。已经设定为 我的文档 。")
@@ -125,13 +125,13 @@ Partial Public Class MainWindow
         V水印像素H = V水印H * PixBuffer4H
 
         ' 创建出一个实指令。
-        Dim ACmndOneCancer As ClsExeCMDOne = OneCancer(strInputTool4TakeSShot)
-        Dim strExeCmdModle As String = ACmndOneCancer.Get指令的通用表达式(strInputTask4TakeSShot)
-        Dim strCmdRmk As String = ACmndOneCancer.Get指令的备注(strInputTask4TakeSShot)
+        Dim ACmndOneCancer As ClsExeCMDOne = OneCancer(strWorkerID)
+        Dim strExeCmdModle As String = ACmndOneCancer.Get指令的通用表达式(strInstructionName)
+        Dim strCmdRmk As String = ACmndOneCancer.Get指令的备注(strInstructionName)
         Dim strOutPutFilePath As String = ACmndOneCancer.输出文件全路径
-        Dim strPriority As String = "0"
+        Dim strTotalFrames As String = "0"
         '   '   开始创建一个新任务的数据节点
-        xmlANewTaskDataNode = MakeUpATaskItemXMLNode(System.IO.Path.GetFileName(TheFileNow.strOriginFilePath), strOutPutFilePath, strCmdRmk, strExeCmdModle, strInputTool4TakeSShot, strPriority)
+        xmlANewTaskDataNode = MakeUpATaskItemXMLNode(System.IO.Path.GetFileName(TheFileNow.strOriginFilePath), strOutPutFilePath, strCmdRmk, strExeCmdModle, strWorkerID, strTotalFrames)
 
         AskTaskCrab2TakeANewMission(xmlANewTaskDataNode)
     End Sub
@@ -142,22 +142,22 @@ Partial Public Class MainWindow
             '   下面是处理一个指令到任务列表
             '   指令所用工具（程序）是已确定的。
             Dim xmlANewTaskDataNode As System.Xml.XmlElement
-            Dim strInputTool4TakeSShot As String = "Device_5kh1edgq"
+            Dim strWorkerID As String = "Device_5kh1edgq"
             '  指令的类型（接口）是按用户指令修改的。
-            Dim strInputTask4TakeSShot As String = "IVideo2BlackWhite"
+            Dim strInstructionName As String = "IVideo2BlackWhite"
             ''   下面要处理一个指令到任务列表
             If Not System.IO.Directory.Exists(V截取屏SaveTo) Then
                 MsgBox("文件处理后的存储目录不存在。已经设定为 我的文档 。")
                 V截取屏SaveTo = 默认保存目录
             End If
             ' 创建出一个实指令。
-            Dim ACmndOneCancer As ClsExeCMDOne = OneCancer(strInputTool4TakeSShot)
-            Dim strExeCmdModle As String = ACmndOneCancer.Get指令的通用表达式(strInputTask4TakeSShot)
-            Dim strCmdRmk As String = ACmndOneCancer.Get指令的备注(strInputTask4TakeSShot)
+            Dim ACmndOneCancer As ClsExeCMDOne = OneCancer(strWorkerID)
+            Dim strExeCmdModle As String = ACmndOneCancer.Get指令的通用表达式(strInstructionName)
+            Dim strCmdRmk As String = ACmndOneCancer.Get指令的备注(strInstructionName)
             Dim strOutPutFilePath As String = ACmndOneCancer.输出文件全路径
-            Dim strPriority As String = "0"
+            Dim strTotalFrames As String = "0"
             ''''开始创建一个新任务的数据节点
-            xmlANewTaskDataNode = MakeUpATaskItemXMLNode(System.IO.Path.GetFileName(TheFileNow.strOriginFilePath), strOutPutFilePath, strCmdRmk, strExeCmdModle, strInputTool4TakeSShot, strPriority)
+            xmlANewTaskDataNode = MakeUpATaskItemXMLNode(System.IO.Path.GetFileName(TheFileNow.strOriginFilePath), strOutPutFilePath, strCmdRmk, strExeCmdModle, strWorkerID, strTotalFrames)
             AskTaskCrab2TakeANewMission(xmlANewTaskDataNode)
         End If
     End Sub
@@ -168,22 +168,22 @@ Partial Public Class MainWindow
             '   下面是处理一个指令到任务列表
             '   指令所用工具（程序）是已确定的。
             Dim xmlANewTaskDataNode As System.Xml.XmlElement
-            Dim strInputTool4TakeSShot As String = "Device_5kh1edgq"
+            Dim strWorkerID As String = "Device_5kh1edgq"
             '  指令的类型（接口）是按用户指令修改的。
-            Dim strInputTask4TakeSShot As String = "IAudioVolumeAdd10dB"
+            Dim strInstructionName As String = "IAudioVolumeAdd10dB"
             ''   下面要处理一个指令到任务列表
             If Not System.IO.Directory.Exists(V截取屏SaveTo) Then
                 MsgBox("文件处理后的存储目录不存在。已经设定为 我的文档 。")
                 V截取屏SaveTo = 默认保存目录
             End If
             ' 创建出一个实指令。
-            Dim ACmndOneCancer As ClsExeCMDOne = OneCancer(strInputTool4TakeSShot)
-            Dim strExeCmdModle As String = ACmndOneCancer.Get指令的通用表达式(strInputTask4TakeSShot)
-            Dim strCmdRmk As String = ACmndOneCancer.Get指令的备注(strInputTask4TakeSShot)
+            Dim ACmndOneCancer As ClsExeCMDOne = OneCancer(strWorkerID)
+            Dim strExeCmdModle As String = ACmndOneCancer.Get指令的通用表达式(strInstructionName)
+            Dim strCmdRmk As String = ACmndOneCancer.Get指令的备注(strInstructionName)
             Dim strOutPutFilePath As String = ACmndOneCancer.输出文件全路径
-            Dim strPriority As String = "0"
+            Dim strTotalFrames As String = "0"
             ''''开始创建一个新任务的数据节点
-            xmlANewTaskDataNode = MakeUpATaskItemXMLNode(System.IO.Path.GetFileName(TheFileNow.strOriginFilePath), strOutPutFilePath, strCmdRmk, strExeCmdModle, strInputTool4TakeSShot, strPriority)
+            xmlANewTaskDataNode = MakeUpATaskItemXMLNode(System.IO.Path.GetFileName(TheFileNow.strOriginFilePath), strOutPutFilePath, strCmdRmk, strExeCmdModle, strWorkerID, strTotalFrames)
             AskTaskCrab2TakeANewMission(xmlANewTaskDataNode)
         End If
     End Sub
@@ -195,9 +195,9 @@ Partial Public Class MainWindow
         '  下面是处理一个指令到任务列表
         '  指令所用工具（程序）是已确定的。
         Dim xmlANewTaskDataNode As System.Xml.XmlElement
-        Dim strInputTool4TakeSShot As String = "Device_5kh1edgq"
+        Dim strWorkerID As String = "Device_5kh1edgq"
         '  指令的类型（接口）是按用户指令修改的。
-        Dim strInputTask4TakeSShot As String = V选择框类型.ToString
+        Dim strInstructionName As String = V选择框类型.ToString
         '   下面要处理一个指令到任务列表
         If Not System.IO.Directory.Exists(V截取屏SaveTo) Then
             MsgBox("文件处理后的存储目录不存在。已经设定为 我的文档 。")
@@ -233,14 +233,14 @@ Partial Public Class MainWindow
 
         '  当指令生成的图片异常的时候，需要指令对图片直接进行处理，而不是生成一个视频再把视频输出为图片，后者会产生缩放。
         ' 创建出一个实指令。
-        Dim ACmndOneCancer As ClsExeCMDOne = OneCancer(strInputTool4TakeSShot)
-        Dim strExeCmdModle As String = ACmndOneCancer.Get指令的通用表达式(strInputTask4TakeSShot)
-        Dim strCmdRmk As String = ACmndOneCancer.Get指令的备注(strInputTask4TakeSShot)
+        Dim ACmndOneCancer As ClsExeCMDOne = OneCancer(strWorkerID)
+        Dim strExeCmdModle As String = ACmndOneCancer.Get指令的通用表达式(strInstructionName)
+        Dim strCmdRmk As String = ACmndOneCancer.Get指令的备注(strInstructionName)
         Dim strOutPutFilePath As String = ACmndOneCancer.输出文件全路径
-        Dim strPriority As String = "0"
+        Dim strTotalFrames As String = "0"
 
         ''''开始创建一个新任务的数据节点
-        xmlANewTaskDataNode = MakeUpATaskItemXMLNode(System.IO.Path.GetFileName(TheFileNow.strOriginFilePath), strOutPutFilePath, strCmdRmk, strExeCmdModle, strInputTool4TakeSShot, strPriority)
+        xmlANewTaskDataNode = MakeUpATaskItemXMLNode(System.IO.Path.GetFileName(TheFileNow.strOriginFilePath), strOutPutFilePath, strCmdRmk, strExeCmdModle, strWorkerID, strTotalFrames)
 
         AskTaskCrab2TakeANewMission(xmlANewTaskDataNode)
     End Sub

@@ -234,8 +234,8 @@ Partial Public Class MainWindow
     ''第二步 配置关键信息 文件名字 保存到 设备名字 个性指令文本，这个比较有挑战 如果那么后面的步整理成XML任务文件
     ''第三步 把初始化任务信息写入任务列表XML文件
     Private Sub Tbtn_CreateContentView_Click(sender As Object, e As RoutedEventArgs) Handles Tbtn_CreateContentView.Click
-        Dim strDAVPptoGetDeviceName As String = "Device_5kh1edgq"   '' 这是加工设备的名字
-        Dim strDAVPptoGetDeviceCMD As String = "I_Preview4Test"   '' 这是视图/图片复制，缩放定存为 副本 是工具产生的任务
+        Dim strWorkerID As String = "Device_5kh1edgq"   '' 这是加工设备的名字
+        Dim strInstructionName As String = "I_Preview4Test"   '' 这是视图/图片复制，缩放定存为 副本 是工具产生的任务
         ' If the output directory is missing, the default save directory is used before the task
         ' is built.
         If Not Directory.Exists(V截取屏SaveTo) Then
@@ -243,15 +243,15 @@ Partial Public Class MainWindow
             V截取屏SaveTo = 默认保存目录
         End If
         ' The fixed device must be registered and be a ClsExeCMDOne, or this cast fails.
-        Dim c1 As ClsExeCMDOne = CType(OneCancer(strDAVPptoGetDeviceName), ClsExeCMDOne)
-        Dim strCMD As String = c1.Get指令的通用表达式(strDAVPptoGetDeviceCMD) '  图片视图复制/缩放/定存副本工具 是 "I_Preview4Test"
-        Dim strCMDRemark As String = c1.Get指令的备注(strDAVPptoGetDeviceCMD)
-        Dim strExePath As String = c1.输出文件全路径
-        Dim strScanStatus4Result As String = "0"    '' 制造OK了
+        Dim c1 As ClsExeCMDOne = CType(OneCancer(strWorkerID), ClsExeCMDOne)
+        Dim strCMD As String = c1.Get指令的通用表达式(strInstructionName) '  图片视图复制/缩放/定存副本工具 是 "I_Preview4Test"
+        Dim strCMDRemark As String = c1.Get指令的备注(strInstructionName)
+        Dim strOutputPath As String = c1.输出文件全路径
+        Dim strTotalFrames As String = "0"    '' 制造OK了
         ' The task is built from the current file's name only, plus the device's output path, the
         ' command text and its remark.
-        Dim UINew As Xml.XmlElement = Me.MakeUpATaskItemXMLNode(System.IO.Path.GetFileName(Me.TheFileNow.strOriginFilePath), strExePath, strCMDRemark, _
-                                                       strCMD, strDAVPptoGetDeviceName, strScanStatus4Result)
+        Dim UINew As Xml.XmlElement = Me.MakeUpATaskItemXMLNode(System.IO.Path.GetFileName(Me.TheFileNow.strOriginFilePath), strOutputPath, strCMDRemark, _
+                                                       strCMD, strWorkerID, strTotalFrames)
         '剩下的事情 就是发布任务让文件处理
         Me.AskTaskCrab2TakeANewMission(UINew)  ''发布新任务
     End Sub
