@@ -64,10 +64,10 @@ Partial Public Class MainWindow
             Else
 
                 If VCFrameListBoxIsChecked Then
-                    Dim objGifImg3 As System.Windows.Media.Imaging.GifBitmapDecoder
+                    Dim gifDecoder As System.Windows.Media.Imaging.GifBitmapDecoder
 
                     Try
-                        objGifImg3 = New System.Windows.Media.Imaging.GifBitmapDecoder(New System.Uri(strFileFullPath), BitmapCreateOptions.None, BitmapCacheOption.Default)
+                        gifDecoder = New System.Windows.Media.Imaging.GifBitmapDecoder(New System.Uri(strFileFullPath), BitmapCreateOptions.None, BitmapCacheOption.Default)
 
                     Catch ex As Exception
                         showDebug("错误的gif文件!不能解析。")
@@ -77,21 +77,21 @@ Partial Public Class MainWindow
 
                     ' VB arrays take an upper bound, so Count - 1 gives exactly Count slots; zero
                     ' frames gives an empty array.
-                    Dim frameCounter As Integer = objGifImg3.Frames.Count - 1
+                    Dim frameCounter As Integer = gifDecoder.Frames.Count - 1
                     ReDim TempList4gifframe(frameCounter)
 
-                    For indexframe As Integer = 0 To objGifImg3.Frames.Count - 1
+                    For indexframe As Integer = 0 To gifDecoder.Frames.Count - 1
 
                         ' The list binds to frozen clones, which are read-only and can be shared
                         ' across threads.
-                        TempList4gifframe(indexframe) = objGifImg3.Frames.Item(indexframe).Clone
-                        objGifImg3.Frames.Item(indexframe).Freeze()
+                        TempList4gifframe(indexframe) = gifDecoder.Frames.Item(indexframe).Clone
+                        gifDecoder.Frames.Item(indexframe).Freeze()
                         TempList4gifframe(indexframe).Freeze()
 
                     Next
                     ListBox4GifFlames.ItemsSource = TempList4gifframe
 
-                    objGifImg3 = Nothing
+                    gifDecoder = Nothing
                 End If
             End If
 
@@ -429,10 +429,10 @@ Partial Public Class MainWindow
         End If
 
         If VCFrameListBoxIsChecked Then
-            Dim objGifImg3 As System.Windows.Media.Imaging.GifBitmapDecoder
+            Dim gifDecoder As System.Windows.Media.Imaging.GifBitmapDecoder
 
             Try
-                objGifImg3 = New System.Windows.Media.Imaging.GifBitmapDecoder(New System.Uri(V当前文件全路径), BitmapCreateOptions.None, BitmapCacheOption.Default)
+                gifDecoder = New System.Windows.Media.Imaging.GifBitmapDecoder(New System.Uri(V当前文件全路径), BitmapCreateOptions.None, BitmapCacheOption.Default)
 
             Catch ex As Exception
                 showDebug("错误的gif文件!不能解析。")
@@ -440,13 +440,13 @@ Partial Public Class MainWindow
             End Try
 
 
-            Dim frameCounter As Integer = objGifImg3.Frames.Count - 1
+            Dim frameCounter As Integer = gifDecoder.Frames.Count - 1
             ReDim TempList4gifframe(frameCounter)
 
-            For indexframe As Integer = 0 To objGifImg3.Frames.Count - 1
+            For indexframe As Integer = 0 To gifDecoder.Frames.Count - 1
 
-                TempList4gifframe(indexframe) = objGifImg3.Frames.Item(indexframe).Clone
-                objGifImg3.Frames.Item(indexframe).Freeze()
+                TempList4gifframe(indexframe) = gifDecoder.Frames.Item(indexframe).Clone
+                gifDecoder.Frames.Item(indexframe).Freeze()
                 TempList4gifframe(indexframe).Freeze()
 
             Next
@@ -569,7 +569,7 @@ Partial Public Class MainWindow
         ' Unlisted extensions stay TOthers.
         If DSSystem.Tables("FileExtensionsTable").Rows.Contains(strFileExtension) Then eFileType = Module4GlobalData.getTableData("FileExtensionsTable", strFileExtension, "用户类型")
         '首先获取文件类型，来展示到不同的大致的UI面板上 的UI面板上，
-        Dim objGifImg3 As System.Windows.Media.Imaging.BitmapImage = Nothing
+        Dim objDisplayImage As System.Windows.Media.Imaging.BitmapImage = Nothing
 
 
         Select Case eFileType
@@ -583,11 +583,11 @@ Partial Public Class MainWindow
                 V当前图片像素宽 = gifDecoder.Frames.FirstOrDefault().PixelWidth
                 V当前图片像素高 = gifDecoder.Frames.FirstOrDefault().PixelHeight
 
-                Dim intFrameYesOrNo As Integer = gifDecoder.Frames.Count
-                V当前图片文件帧数 = intFrameYesOrNo
+                Dim intFrameCount As Integer = gifDecoder.Frames.Count
+                V当前图片文件帧数 = intFrameCount
                 ' And binds tighter than Or, so this reads: GIF type, or a multi-frame file whose
                 ' extension is ".jpg", or a multi-frame file whose extension is ".jpeg".
-                If EnumTFileType.TGif = eFileType Or (intFrameYesOrNo > 1) And V当前文件扩展名 = ".jpg" Or (intFrameYesOrNo > 1) And V当前文件扩展名 = ".jpeg" Then
+                If EnumTFileType.TGif = eFileType Or (intFrameCount > 1) And V当前文件扩展名 = ".jpg" Or (intFrameCount > 1) And V当前文件扩展名 = ".jpeg" Then
 
                     V当前文件是GIF = True
                     V当前文件联合显示屏显示索引 = EnumTDisplayScreenIndex.TME4AV
@@ -597,20 +597,20 @@ Partial Public Class MainWindow
                 End If
 
 
-                objGifImg3 = New System.Windows.Media.Imaging.BitmapImage()
-                objGifImg3.BeginInit()
-                objGifImg3.UriSource = New System.Uri(strFilePath)
+                objDisplayImage = New System.Windows.Media.Imaging.BitmapImage()
+                objDisplayImage.BeginInit()
+                objDisplayImage.UriSource = New System.Uri(strFilePath)
                 If V当前图片像素宽 > 9600 Then
-                    objGifImg3.DecodePixelWidth = 9600
+                    objDisplayImage.DecodePixelWidth = 9600
                 ElseIf V当前图片像素高 > 9600 Then
-                    objGifImg3.DecodePixelHeight = 9600
+                    objDisplayImage.DecodePixelHeight = 9600
                 Else
-                    objGifImg3.DecodePixelWidth = V当前图片像素宽
-                    objGifImg3.DecodePixelHeight = V当前图片像素高
+                    objDisplayImage.DecodePixelWidth = V当前图片像素宽
+                    objDisplayImage.DecodePixelHeight = V当前图片像素高
                 End If
-                objGifImg3.EndInit()
+                objDisplayImage.EndInit()
 
-                objGifImg3.Freeze()
+                objDisplayImage.Freeze()
                 gifDecoder = Nothing
 
 
@@ -654,7 +654,7 @@ Partial Public Class MainWindow
             Case EnumTDisplayScreenIndex.TIMG4Pic
 
                 Img4SingleImage.Source = Nothing
-                Img4SingleImage.Source = objGifImg3
+                Img4SingleImage.Source = objDisplayImage
 
             Case EnumTDisplayScreenIndex.TME4AV
 
@@ -737,12 +737,12 @@ Partial Public Class MainWindow
         Dim num As Byte = 128
         Dim by As Byte
         Dim endByte As Integer = 0
-        Dim hasChar As Boolean = True
+        Dim bnlIsPureAscii As Boolean = True
 #Disable Warning BC42016 ' 从类型“Integer”到类型“Byte”的转换是隐式的。
         For i = 0 To ActNumber - 1
             by = Bytes4Check(i)
             If (by And num) Then
-                hasChar = False
+                bnlIsPureAscii = False
                 If (endByte = 0) Then
                     If (by >= 128) Then
                         If (by >= 252 And by <= 253) Then
@@ -769,7 +769,7 @@ Partial Public Class MainWindow
         Next
 #Enable Warning BC42016 ' 从类型“Integer”到类型“Byte”的转换是隐式的。
 
-        If hasChar Then
+        If bnlIsPureAscii Then
             CheckIsUTF8 = Nothing
         Else
             CheckIsUTF8 = Encoding.UTF8
