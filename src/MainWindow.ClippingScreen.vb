@@ -566,28 +566,28 @@ Partial Public Class MainWindow
     Private Sub onTopDragDelta(ByVal sender As Object, ByVal e As DragDeltaEventArgs)
         If V截取屏ShowIsLocked Then Exit Sub
 
-        Dim strDifferZ As Double
+        Dim dblDifferY As Double
         ' Moving the top edge changes Y and H in opposite directions, which keeps the bottom edge
         ' fixed.
-        Dim new_Z As Double = V截取屏坐标Y + e.VerticalChange
+        Dim new_Y As Double = V截取屏坐标Y + e.VerticalChange
         Dim new_H As Double = V截取屏H - e.VerticalChange
         Dim nPntBoundary = TheFileNowFE.TranslatePoint(New Point(0, 0), Me)
         ' Past the top bound, Y snaps to the bound and H grows by the distance actually moved, so
         ' the bottom still stays put.
-        If new_Z < nPntBoundary.Y Then
-            strDifferZ = V截取屏坐标Y - nPntBoundary.Y
+        If new_Y < nPntBoundary.Y Then
+            dblDifferY = V截取屏坐标Y - nPntBoundary.Y
             V截取屏坐标Y = nPntBoundary.Y
-            V截取屏H = V截取屏H + strDifferZ
+            V截取屏H = V截取屏H + dblDifferY
         Else
             ' Below the minimum height, H is pinned and Y shifts down by the amount H lost. For
             ' example, with Y 50, H 100, a minimum of 20 and a drag of 90, the result is Y 130 and
             ' H 20, and the bottom stays at 150.
             If new_H < Grid4ClippingScreenBoard.MinHeight Then
-                strDifferZ = V截取屏H - Grid4ClippingScreenBoard.MinHeight
-                V截取屏坐标Y = V截取屏坐标Y + strDifferZ
+                dblDifferY = V截取屏H - Grid4ClippingScreenBoard.MinHeight
+                V截取屏坐标Y = V截取屏坐标Y + dblDifferY
                 V截取屏H = Grid4ClippingScreenBoard.MinHeight
             Else
-                V截取屏坐标Y = new_Z
+                V截取屏坐标Y = new_Y
                 V截取屏H = V截取屏H - e.VerticalChange
             End If
         End If
@@ -595,18 +595,18 @@ Partial Public Class MainWindow
 
     Private Sub onLeftDragDelta(ByVal sender As Object, ByVal e As DragDeltaEventArgs)
         If V截取屏ShowIsLocked Then Exit Sub
-        Dim strDifferX As Double
+        Dim dblDifferX As Double
         Dim new_X As Double = V截取屏坐标X + e.HorizontalChange
         Dim new_W As Double = V截取屏W - e.HorizontalChange
         Dim nPntBoundary = TheFileNowFE.TranslatePoint(New Point(0, 0), Me)
         If new_X < nPntBoundary.X Then
-            strDifferX = V截取屏坐标X - nPntBoundary.X
+            dblDifferX = V截取屏坐标X - nPntBoundary.X
             V截取屏坐标X = nPntBoundary.X
-            V截取屏W = V截取屏W + strDifferX
+            V截取屏W = V截取屏W + dblDifferX
         Else
             If new_W < Grid4ClippingScreenBoard.MinWidth Then
-                strDifferX = V截取屏W - Grid4ClippingScreenBoard.MinWidth
-                V截取屏坐标X = V截取屏坐标X + strDifferX
+                dblDifferX = V截取屏W - Grid4ClippingScreenBoard.MinWidth
+                V截取屏坐标X = V截取屏坐标X + dblDifferX
                 V截取屏W = Grid4ClippingScreenBoard.MinWidth
             Else
                 V截取屏坐标X = new_X
@@ -618,13 +618,13 @@ Partial Public Class MainWindow
     Private Sub onRightDragDelta(ByVal sender As Object, ByVal e As DragDeltaEventArgs)
         If V截取屏ShowIsLocked Then Exit Sub
         Dim new_W As Double = V截取屏W + e.HorizontalChange
-        Dim strDifferW As Double
+        Dim dblDifferW As Double
         Dim nPntBoundary = TheFileNowFE.TranslatePoint(New Point(0, 0), Me)
         ' Past the right bound, W grows only enough for the right edge to meet the content edge
         ' exactly.
         If V截取屏坐标X + new_W > nPntBoundary.X + (TheFileNowFE.ActualWidth) * V联合显示屏X缩放 Then
-            strDifferW = nPntBoundary.X + (TheFileNowFE.ActualWidth) * V联合显示屏X缩放 - (V截取屏坐标X + V截取屏W)
-            V截取屏W = V截取屏W + strDifferW
+            dblDifferW = nPntBoundary.X + (TheFileNowFE.ActualWidth) * V联合显示屏X缩放 - (V截取屏坐标X + V截取屏W)
+            V截取屏W = V截取屏W + dblDifferW
         Else
             If new_W < Grid4ClippingScreenBoard.MinWidth Then
                 V截取屏W = Grid4ClippingScreenBoard.MinWidth
@@ -642,8 +642,8 @@ Partial Public Class MainWindow
         ' Past the bottom bound, H grows only enough for the bottom edge to meet the content edge
         ' exactly.
         If V截取屏坐标Y + new_H > nPntBoundary.Y + (TheFileNowFE.ActualHeight) * V联合显示屏Y缩放 Then
-            Dim strDifferH As Double = nPntBoundary.Y + (TheFileNowFE.ActualHeight) * V联合显示屏Y缩放 - (V截取屏坐标Y + V截取屏H)
-            V截取屏H = V截取屏H + strDifferH
+            Dim dblDifferH As Double = nPntBoundary.Y + (TheFileNowFE.ActualHeight) * V联合显示屏Y缩放 - (V截取屏坐标Y + V截取屏H)
+            V截取屏H = V截取屏H + dblDifferH
         Else
             If new_H < Grid4ClippingScreenBoard.MinHeight Then
                 V截取屏H = Grid4ClippingScreenBoard.MinHeight
@@ -660,35 +660,35 @@ Partial Public Class MainWindow
     Private Sub OnTopLeft_DragDelta(sender As Object, e As Primitives.DragDeltaEventArgs)
         If V截取屏ShowIsLocked Then Exit Sub
         Dim new_X As Double = V截取屏坐标X + e.HorizontalChange
-        Dim new_Z As Double = V截取屏坐标Y + e.VerticalChange
+        Dim new_Y As Double = V截取屏坐标Y + e.VerticalChange
         Dim new_H As Double = V截取屏H - e.VerticalChange
         Dim new_W As Double = V截取屏W - e.HorizontalChange
-        Dim strDifferX As Double
-        Dim strDifferZ As Double
+        Dim dblDifferX As Double
+        Dim dblDifferY As Double
         Dim nPntBoundary = TheFileNowFE.TranslatePoint(New Point(0, 0), Me)
-        If new_Z < nPntBoundary.Y Then
-            strDifferZ = V截取屏坐标Y - nPntBoundary.Y
+        If new_Y < nPntBoundary.Y Then
+            dblDifferY = V截取屏坐标Y - nPntBoundary.Y
             V截取屏坐标Y = nPntBoundary.Y
-            V截取屏H = V截取屏H + strDifferZ
+            V截取屏H = V截取屏H + dblDifferY
         Else
             If new_H < Grid4ClippingScreenBoard.MinHeight Then
-                strDifferZ = V截取屏H - Grid4ClippingScreenBoard.MinHeight
-                V截取屏坐标Y = V截取屏坐标Y + strDifferZ
+                dblDifferY = V截取屏H - Grid4ClippingScreenBoard.MinHeight
+                V截取屏坐标Y = V截取屏坐标Y + dblDifferY
                 V截取屏H = Grid4ClippingScreenBoard.MinHeight
             Else
-                V截取屏坐标Y = new_Z
+                V截取屏坐标Y = new_Y
                 V截取屏H = V截取屏H - e.VerticalChange
             End If
         End If
 
         If new_X < nPntBoundary.X Then
-            strDifferX = V截取屏坐标X - nPntBoundary.X
+            dblDifferX = V截取屏坐标X - nPntBoundary.X
             V截取屏坐标X = nPntBoundary.X
-            V截取屏W = V截取屏W + strDifferX
+            V截取屏W = V截取屏W + dblDifferX
         Else
             If new_W < Grid4ClippingScreenBoard.MinWidth Then
-                strDifferX = V截取屏W - Grid4ClippingScreenBoard.MinWidth
-                V截取屏坐标X = V截取屏坐标X + strDifferX
+                dblDifferX = V截取屏W - Grid4ClippingScreenBoard.MinWidth
+                V截取屏坐标X = V截取屏坐标X + dblDifferX
                 V截取屏W = Grid4ClippingScreenBoard.MinWidth
             Else
                 V截取屏坐标X = new_X
@@ -701,29 +701,29 @@ Partial Public Class MainWindow
         If V截取屏ShowIsLocked Then Exit Sub
 
         Dim new_W As Double = V截取屏W + e.HorizontalChange
-        Dim new_Z As Double = V截取屏坐标Y + e.VerticalChange
+        Dim new_Y As Double = V截取屏坐标Y + e.VerticalChange
         Dim new_H As Double = V截取屏H - e.VerticalChange
-        Dim strDifferZ As Double
-        Dim strDifferW As Double
+        Dim dblDifferY As Double
+        Dim dblDifferW As Double
         Dim nPntBoundary = TheFileNowFE.TranslatePoint(New Point(0, 0), Me)
-        If new_Z < nPntBoundary.Y Then
-            strDifferZ = V截取屏坐标Y - nPntBoundary.Y
+        If new_Y < nPntBoundary.Y Then
+            dblDifferY = V截取屏坐标Y - nPntBoundary.Y
             V截取屏坐标Y = nPntBoundary.Y
-            V截取屏H = V截取屏H + strDifferZ
+            V截取屏H = V截取屏H + dblDifferY
         Else
             If new_H < Grid4ClippingScreenBoard.MinHeight Then
-                strDifferZ = V截取屏H - Grid4ClippingScreenBoard.MinHeight
-                V截取屏坐标Y = V截取屏坐标Y + strDifferZ
+                dblDifferY = V截取屏H - Grid4ClippingScreenBoard.MinHeight
+                V截取屏坐标Y = V截取屏坐标Y + dblDifferY
                 V截取屏H = Grid4ClippingScreenBoard.MinHeight
             Else
-                V截取屏坐标Y = new_Z
+                V截取屏坐标Y = new_Y
                 V截取屏H = V截取屏H - e.VerticalChange
             End If
         End If
 
         If V截取屏坐标X + new_W > nPntBoundary.X + (TheFileNowFE.ActualWidth) * V联合显示屏X缩放 Then
-            strDifferW = nPntBoundary.X + (TheFileNowFE.ActualWidth) * V联合显示屏X缩放 - (V截取屏坐标X + V截取屏W)
-            V截取屏W = V截取屏W + strDifferW
+            dblDifferW = nPntBoundary.X + (TheFileNowFE.ActualWidth) * V联合显示屏X缩放 - (V截取屏坐标X + V截取屏W)
+            V截取屏W = V截取屏W + dblDifferW
         Else
             If new_W < Grid4ClippingScreenBoard.MinWidth Then
                 V截取屏W = Grid4ClippingScreenBoard.MinWidth
@@ -739,13 +739,13 @@ Partial Public Class MainWindow
         Dim new_X As Double = V截取屏坐标X + e.HorizontalChange
         Dim new_W As Double = V截取屏W - e.HorizontalChange
         Dim new_H As Double = V截取屏H + e.VerticalChange
-        Dim strDifferX As Double
-        Dim strDifferH As Double
+        Dim dblDifferX As Double
+        Dim dblDifferH As Double
 
         Dim nPntBoundary = TheFileNowFE.TranslatePoint(New Point(0, 0), Me)
         If V截取屏坐标Y + new_H > nPntBoundary.Y + (TheFileNowFE.ActualHeight) * V联合显示屏Y缩放 Then
-            strDifferH = nPntBoundary.Y + (TheFileNowFE.ActualHeight) * V联合显示屏Y缩放 - (V截取屏坐标Y + V截取屏H)
-            V截取屏H = V截取屏H + strDifferH
+            dblDifferH = nPntBoundary.Y + (TheFileNowFE.ActualHeight) * V联合显示屏Y缩放 - (V截取屏坐标Y + V截取屏H)
+            V截取屏H = V截取屏H + dblDifferH
         Else
             If new_H < Grid4ClippingScreenBoard.MinHeight Then
                 V截取屏H = Grid4ClippingScreenBoard.MinHeight
@@ -755,13 +755,13 @@ Partial Public Class MainWindow
         End If
 
         If new_X < nPntBoundary.X Then
-            strDifferX = V截取屏坐标X - nPntBoundary.X
+            dblDifferX = V截取屏坐标X - nPntBoundary.X
             V截取屏坐标X = nPntBoundary.X
-            V截取屏W = V截取屏W + strDifferX
+            V截取屏W = V截取屏W + dblDifferX
         Else
             If new_W < Grid4ClippingScreenBoard.MinWidth Then
-                strDifferX = V截取屏W - Grid4ClippingScreenBoard.MinWidth
-                V截取屏坐标X = V截取屏坐标X + strDifferX
+                dblDifferX = V截取屏W - Grid4ClippingScreenBoard.MinWidth
+                V截取屏坐标X = V截取屏坐标X + dblDifferX
                 V截取屏W = Grid4ClippingScreenBoard.MinWidth
             Else
                 V截取屏坐标X = new_X

@@ -175,7 +175,7 @@ Partial Public Class MainWindow
                         '应该限定缩略图片生成的时间长度，防止耗时过长。
                         ' The task may outlive the wait, so it keeps its own copies of the two paths.
                         Dim strPicPath As String = strPath4ThumbPath, strThumbPath As String = TTT4ThumbPath
-                        Dim Dong = System.Threading.Tasks.Task.Run(
+                        Dim tskThumbnail = System.Threading.Tasks.Task.Run(
                             Sub()
                                 '生成缩略图片文件
                                 Try
@@ -192,9 +192,9 @@ Partial Public Class MainWindow
                             ' milliseconds. After a timeout the task is not cancelled and may
                             ' still write the thumbnail later, which a later visit to the folder
                             ' then picks up through File.Exists.
-                            Dong.Wait(VCCreateThumbOverTimeMS)
+                            tskThumbnail.Wait(VCCreateThumbOverTimeMS)
 
-                            If Dong.IsCompleted Then
+                            If tskThumbnail.IsCompleted Then
                                 '设置用以显示的图片文件的Path。
                                 uriImage4ThumbnailDisplay = New Uri(TTT4ThumbPath)
                             Else

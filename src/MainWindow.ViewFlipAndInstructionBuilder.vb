@@ -29,18 +29,18 @@ Partial Public Class MainWindow
             ' This value is static, so it keeps its value between ticks. The GIF branch steps the
             ' position by 0.1 s on each tick and goes back to 0.1 once it passes 3. For example,
             ' the ticks give 0.1, 0.2, … about 3.1, then 0.1 again.
-            Static dblTest As Double = 0
+            Static dblGifPosition As Double = 0
             Select Case V副屏SourceType
                 Case EnumTFileType.TVideo, EnumTFileType.TAudio
                     Sub_Sld4AVPlayTime.Value = Sub_ME4AVPlayNow.Position.TotalSeconds
                 Case EnumTFileType.TGif
                     '替换方案
-                    If 3 < dblTest Then
-                        dblTest = 0.1
+                    If 3 < dblGifPosition Then
+                        dblGifPosition = 0.1
                     Else
-                        dblTest += 0.1
+                        dblGifPosition += 0.1
                     End If
-                    Sub_ME4AVPlayNow.Position = TimeSpan.FromSeconds(dblTest)
+                    Sub_ME4AVPlayNow.Position = TimeSpan.FromSeconds(dblGifPosition)
             End Select
             bnlFlag4SubAVTick = False
         End If
