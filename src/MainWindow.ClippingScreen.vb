@@ -253,15 +253,15 @@ Partial Public Class MainWindow
         ' milliseconds. For example, 600,000,000 becomes 60,000 ms and shows as "00:01:00". A zero
         ' duration, as for stills, leaves the text empty. The "hh" format shows only the hours
         ' component, so a span of 24 hours or more wraps.
-        Dim slongDurationMS As Double = MUE4SubSreenII.MediaDuration / (10 ^ 4)
-        Dim DurationTS As TimeSpan = TimeSpan.FromMilliseconds(slongDurationMS)
-        Dim sDurationMS As String = CStr(IIf(0.0R = slongDurationMS, "", DurationTS.ToString("hh\:mm\:ss")))
-        Sub_ScreenIIOnFileSpan.Text = sDurationMS
+        Dim dblDurationMS As Double = MUE4SubSreenII.MediaDuration / (10 ^ 4)
+        Dim DurationTS As TimeSpan = TimeSpan.FromMilliseconds(dblDurationMS)
+        Dim strDuration As String = CStr(IIf(0.0R = dblDurationMS, "", DurationTS.ToString("hh\:mm\:ss")))
+        Sub_ScreenIIOnFileSpan.Text = strDuration
 
         ' Returns file size with appropriate unit
         Dim FileSizeSuffixes = {"B", "KB", "MB", "GB", "TB", "PB"}
         Dim i = 0, IncrValue As Double = 1024
-        Dim FileSizeLenNowf = ""
+        Dim strFileSize = ""
         Dim vFileSize As Double = New FileInfo(V副屏IISourcePath).Length
         While vFileSize >= IncrValue
             vFileSize = vFileSize / IncrValue
@@ -270,17 +270,17 @@ Partial Public Class MainWindow
 
         ' Sizes are divided by 1024 until below 1024. For example, 1,536 bytes gives " [1.5 KB]".
         ' A zero-byte file gives " [0 B]".
-        FileSizeLenNowf = String.Format(" [{0:0.##}", vFileSize) & " " & FileSizeSuffixes(i) & "]"
+        strFileSize = String.Format(" [{0:0.##}", vFileSize) & " " & FileSizeSuffixes(i) & "]"
 
         Sub_ScreenIIOnFileName.Text = Path.GetFileName(V副屏IISourcePath)
-        Sub_ScreenIIOnFileSize.Text = FileSizeLenNowf
+        Sub_ScreenIIOnFileSize.Text = strFileSize
 
         Dim szInPixelnp As System.Drawing.Size = New System.Drawing.Size(MUE4SubSreenII.NaturalVideoWidth, MUE4SubSreenII.NaturalVideoHeight)
 
         ' A zero natural width means there is no video frame, as for audio, so the size text is
         ' cleared.
-        Dim nPixelHW = CStr(IIf(0 = szInPixelnp.Width, "", CStr(szInPixelnp.Width) & "x" & CStr(szInPixelnp.Height)))
-        Sub_ScreenIIOnFileHW.Text = nPixelHW
+        Dim strPixelWH = CStr(IIf(0 = szInPixelnp.Width, "", CStr(szInPixelnp.Width) & "x" & CStr(szInPixelnp.Height)))
+        Sub_ScreenIIOnFileHW.Text = strPixelWH
     End Sub
 
     Private Sub MUE4SubSreenII_MediaEnded(sender As Object, e As RoutedEventArgs) Handles MUE4SubSreenII.MediaEnded
