@@ -72,12 +72,12 @@ Public Class Class4X_OneCancer
     ''' <summary>
     ''' Clears, fills and returns the list it was given, so MasterList and the other list getters
     ''' hand back the same cached object on every read. A caller holding an earlier result sees it
-    ''' refilled. An empty string yields a list with one empty item, not an empty list. An item that
-    ''' contained "/" comes back split in two.
+    ''' refilled. An empty string, or Nothing for a list never set, yields a list with one empty
+    ''' item, not an empty list. An item that contained "/" comes back split in two.
     ''' </summary>
     Public Function UnSerializeSting2ListOfString(strValue As String, ByRef strListReturn As List(Of String)) As List(Of String)
         '从数据库表的自定义属性中得到列表值域，反序列化后返回字符串列表
-        Dim strItems As String() = strValue.Split("/")
+        Dim strItems As String() = If(strValue, "").Split("/")
         If strListReturn Is Nothing Then strListReturn = New List(Of String)
         strListReturn.Clear()
         strListReturn.AddRange(strItems)

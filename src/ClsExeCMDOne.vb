@@ -68,10 +68,11 @@ Public Class ClsExeCMDOne
 
     ''' <summary>
     ''' Fills the list passed in rather than a new one, so callers holding the cached list see it
-    ''' refreshed. An empty string comes back as one empty item, not an empty list.
+    ''' refreshed. An empty string, or Nothing for a list never set, comes back as one empty item,
+    ''' not an empty list.
     ''' </summary>
     Public Function UnSerializeSting2ListOfString(ByVal strValue As String, ByRef strListReturn As List(Of String)) As List(Of String)
-        Dim strArray() As String = strValue.Split(New Char() {ChrSerializeSplitter})
+        Dim strArray() As String = If(strValue, "").Split(New Char() {ChrSerializeSplitter})
         If strListReturn Is Nothing Then
             strListReturn = New List(Of String)
         End If
@@ -877,6 +878,7 @@ Public Class ClsExeCMDOne
             Optional 处理EXIT As Boolean = False)
         Dim strParametersTableName As String = globAction4ID2参数属性表NameString(ID)
         参数属性表 = BuildEmptyDefaultParametersTable(strParametersTableName)
+        DSSystem.Tables.Add(参数属性表)
         Me.setMy类全名()
         Me.ID = ID
         Me.显示名 = "CMDXXX"
@@ -1374,15 +1376,15 @@ Public Class ClsExeCMDOne
                     myProcess.BeginErrorReadLine()
                 End If
                 If OP_Parameters.处理EXIT Then
-                    ' ExitCode can be read only after the process has exited, and this wait
-                    ' ensures that when 处理EXIT is set.
+                    ' ExitCode can be read only after the process has exited, so it is read and
+                    ' reported only after this wait. With 处理EXIT off no exit is reported.
                     myProcess.WaitForExit()
-                End If
 
-                Dim intEC As Integer = myProcess.ExitCode
-                ' Reports the exit as "ExitCode|code|instruction", for example "ExitCode|0|"
-                ' followed by the instruction name, so listeners split it on "|".
-                RaiseEvent Event_Others2Master(Me, New OneMsgEventArgs("ExitCode|" & CStr(intEC) & "|" & 当前指令, "", ""))
+                    Dim intEC As Integer = myProcess.ExitCode
+                    ' Reports the exit as "ExitCode|code|instruction", for example "ExitCode|0|"
+                    ' followed by the instruction name, so listeners split it on "|".
+                    RaiseEvent Event_Others2Master(Me, New OneMsgEventArgs("ExitCode|" & CStr(intEC) & "|" & 当前指令, "", ""))
+                End If
 
                 myProcess.Close()
                 myProcess.Dispose()

@@ -77,9 +77,9 @@ Partial Public Class ClsExeSerialPort
     ''' <returns></returns>
     ''' <remarks></remarks>
     Function UnSerializeSting2ListOfString(ByVal strValue As String, ByRef strListReturn As List(Of String)) As List(Of String)
-        ' Split always returns at least one element: "" becomes a list holding one empty string,
-        ' not an empty list, and "A|B" becomes ["A","B"].
-        Dim strArr As String() = strValue.Split(ChrSerializeSplitter)
+        ' Split always returns at least one element: "" (or Nothing, for a list never set) becomes
+        ' a list holding one empty string, not an empty list, and "A|B" becomes ["A","B"].
+        Dim strArr As String() = If(strValue, "").Split(ChrSerializeSplitter)
         ' The caller's list is cleared and refilled in place, so the returned list is the same
         ' instance that was passed in.
         strListReturn.Clear()
@@ -317,8 +317,7 @@ Partial Public Class ClsExeSerialPort
     Property MasterList As List(Of String) Implements IOneCancer.MasterList
         Get
             ' The hierarchy lists live in the table's ExtendedProperties, not in the 上级/同事/下级
-            ' rows. Until a setter stores a value the property is Nothing, and splitting it
-            ' throws.
+            ' rows. Until a setter stores a value the property is Nothing, which reads as "".
             Dim tempString As String = DirectCast(参数属性表.ExtendedProperties("上级"), String)
             Return UnSerializeSting2ListOfString(tempString, myMasterList)
         End Get

@@ -180,9 +180,9 @@ Partial Public Class MainWindow
     ''' </summary>
     Function UnSerializeSting2ListOfString(ByVal strValue As String, ByRef strListReturn As List(Of String)) As List(Of String)
 
-        ' Split never returns an empty array. An empty string reads back as a list with one
-        ' empty item, not as an empty list.
-        Dim mystrArray As String() = strValue.Split(ChrSerializeSplitter)
+        ' Split never returns an empty array. An empty string, or Nothing for a list never set,
+        ' reads back as a list with one empty item, not as an empty list.
+        Dim mystrArray As String() = If(strValue, "").Split(ChrSerializeSplitter)
         ' The caller's list is cleared and refilled in place, and that same instance is
         ' returned. It must already exist, and any earlier reference to it sees the new
         ' contents.
@@ -414,9 +414,8 @@ Partial Public Class MainWindow
     Dim mySlaverList As New List(Of String)
     Public Property SlaverList As List(Of String) Implements IOneCancer.SlaverList
         Get
-            ' If the "下级" key was never written, strValue is Nothing and the split in
-            ' UnSerializeSting2ListOfString throws. The list must therefore be set before it
-            ' is read.
+            ' If the "下级" key was never written, strValue is Nothing, which
+            ' UnSerializeSting2ListOfString reads as "".
             Dim strValue As String = 参数属性表.ExtendedProperties("下级")
             Return UnSerializeSting2ListOfString(strValue, mySlaverList)
         End Get
