@@ -1091,7 +1091,7 @@ Public Class ClsExeCMDOne
                     Case "A_制式任意输出文件名"
                         strWdSliced = Get随机文件名无扩展()
                     Case "A_输出同名图片序列文件"
-                        strWdSliced = String.Format(转换格式, Get同名图片序列文件合集())
+                        strWdSliced = Get同名图片序列文件合集()
                     Case "A_6位随机字符串"
                         strWdSliced = ""
                     Case "A_2位随机字符串"
@@ -1101,6 +1101,7 @@ Public Class ClsExeCMDOne
                     Case "A_输出同名GIF文件"
                         strWdSliced = Get当前文件名的随机GIF文件名()
                     Case "A_同扩展名随机文件"
+                        strWdSliced = Get当前文件名的随机文件名同扩展()
                     Case "A_VDP等长切割模组"
                         strWdSliced = Get等长切割模组()
                     Case Else
@@ -1116,13 +1117,13 @@ Public Class ClsExeCMDOne
             ' Words whose name contains both 输出 and 文件名 also publish their result as 输出文件全路径 and
             ' Out4Processed, so later steps can find what the tool wrote.
             If 词汇名.Contains("输出") And 词汇名.Contains("文件名") Then '模组产生的数据体将在这里被模组赋值
-                Dim strPath As String
+                ' The spaces and quotes that the format or the piece puts around the path are not
+                ' part of it.
+                Dim strPath As String = statementTotal.Trim().Trim(""""c)
                 ' A "%" marks a numbered sequence pattern such as name_%06d.jpg, which is not a
                 ' single file, so only its folder is recorded as the output location.
-                If statementTotal.Contains("%") Then
-                    strPath = IO.Path.GetDirectoryName(statementTotal)
-                Else
-                    strPath = statementTotal
+                If strPath.Contains("%") Then
+                    strPath = IO.Path.GetDirectoryName(strPath)
                 End If
                 输出文件全路径 = strPath
                 Out4Processed = strPath

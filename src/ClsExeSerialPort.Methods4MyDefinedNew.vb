@@ -409,8 +409,9 @@ Partial Public Class ClsExeSerialPort
                 Case "A_制式任意输出文件名"
                     str名词的通用表达式 = Get随机文件名无扩展()
                 Case "A_同扩展名随机文件"
+                    str名词的通用表达式 = Get当前文件名的随机文件名同扩展()
                 Case "A_输出同名图片序列文件"
-                    str名词的通用表达式 = String.Format(分开名字的转换格式, Get同名图片序列文件合集())
+                    str名词的通用表达式 = Get同名图片序列文件合集()
                 Case "A_6位随机字符串"
                     str名词的通用表达式 = ""
                 Case "A_2位随机字符串"
