@@ -765,6 +765,9 @@ Partial Public Class MainWindow
                 Else
                     endByte -= 1
                 End If
+            ElseIf endByte > 0 Then
+                ' An ASCII byte where a continuation byte is due.
+                Return Nothing
             End If
         Next
 #Enable Warning BC42016 ' 从类型“Integer”到类型“Byte”的转换是隐式的。
