@@ -179,9 +179,12 @@ Partial Public Class MainWindow
                             Sub()
                                 '生成缩略图片文件
                                 Try
-                                    Dim bitmap As New System.Drawing.Bitmap(strPicPath)
-                                    '用System.Drawing.Image.GetThumbnailImageAbort参数需要弄一个回调函数，比较麻烦，这儿是多线程，弄起来更复杂。
-                                    bitmap.GetThumbnailImage(120, 120, Nothing, IntPtr.Zero).Save(strThumbPath)
+                                    Using bitmap As New System.Drawing.Bitmap(strPicPath)
+                                        '用System.Drawing.Image.GetThumbnailImageAbort参数需要弄一个回调函数，比较麻烦，这儿是多线程，弄起来更复杂。
+                                        Using thumbnail = bitmap.GetThumbnailImage(120, 120, Nothing, IntPtr.Zero)
+                                            thumbnail.Save(strThumbPath)
+                                        End Using
+                                    End Using
 
                                 Catch ee As Exception
                                 End Try
@@ -287,8 +290,11 @@ Partial Public Class MainWindow
     ''' <param name="strSaveFilePath">缩略图保存位置</param>
     Private Sub CreateImgThumbnail(strImgFilePath As String, strSaveFilePath As String)
         Try
-            Dim bitmap As New System.Drawing.Bitmap(strImgFilePath)
-            bitmap.GetThumbnailImage(120, 120, Nothing, IntPtr.Zero).Save(strSaveFilePath)
+            Using bitmap As New System.Drawing.Bitmap(strImgFilePath)
+                Using thumbnail = bitmap.GetThumbnailImage(120, 120, Nothing, IntPtr.Zero)
+                    thumbnail.Save(strSaveFilePath)
+                End Using
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.ToString)
