@@ -140,6 +140,11 @@ Partial Public Class MainWindow
                 oneclsIParseVA = New clsParseInfoOfAudio
                 Dim objFolder = CreateObject("Shell.Application").Namespace(Path.GetDirectoryName(str当前文件全路径))
                 Dim objFile = objFolder.ParseName(Path.GetFileName(str当前文件全路径))
+                Dim strPlayTime As String = objFolder.GetDetailsOf(objFile, 27).ToString()
+                ' An empty duration, when the file has no such detail, reads as 0 seconds.
+                If String.IsNullOrEmpty(strPlayTime) Then
+                    strPlayTime = "0"
+                End If
                 '
                 With CType(oneclsIParseVA, clsParseInfoOfAudio)
                     .FileFullPath = str当前文件全路径
@@ -148,9 +153,7 @@ Partial Public Class MainWindow
                     .文件扩展名 = str当前文件扩展名
                     .文件之带扩展名的文件名 = str当前文件之带扩展名的文件名
                     .文件大小 = CStr(lng当前文件大小)
-                    ' Nothing replaces an empty duration here, so an empty detail string makes
-                    ' TimeSpan.Parse throw, and no item is returned.
-                    .时长秒数 = TimeSpan.Parse(objFolder.GetDetailsOf(objFile, 27).ToString()).TotalSeconds
+                    .时长秒数 = TimeSpan.Parse(strPlayTime).TotalSeconds
                 End With
                 ' Audio has no picture, so the size is 0, and that 0 becomes the current display
                 ' size at the end.
