@@ -93,18 +93,20 @@ Partial Public Class MainWindow
                 ' The update goes through the slider's dispatcher because the position event is
                 ' raised by the player, not necessarily on the UI thread.
                 Sub_SldII4AVPlayTime.Dispatcher.BeginInvoke(Sub()
+                                                                Flag4SubScrIIPositionUpdate = True
                                                                 Sub_SldII4AVPlayTime.Value = MUE4SubSreenII.MediaPosition
+                                                                Flag4SubScrIIPositionUpdate = False
                                                             End Sub)
             End If
         End If
     End Sub
 
     ''' <summary>
-    ''' This fires both for user drags and for the programmatic Value updates above. Each time it
-    ''' writes the slider value back as the media position.
+    ''' This fires both for user drags and for the programmatic Value updates above. Only a change
+    ''' that did not come from the player is written back as the media position.
     ''' </summary>
     Private Sub Sub_SldII4AVPlayTime_ValueChanged(sender As Object, e As RoutedPropertyChangedEventArgs(Of Double)) Handles Sub_SldII4AVPlayTime.ValueChanged
-        If EnumTFileType.TPic <> Me.V副屏IISourceType Then
+        If EnumTFileType.TPic <> Me.V副屏IISourceType And Not Flag4SubScrIIPositionUpdate Then
             MUE4SubSreenII.MediaPosition = CLng(Sub_SldII4AVPlayTime.Value)
         End If
     End Sub

@@ -187,6 +187,8 @@ Partial Public Class MainWindow
 
     Private Flag4SubScrIIUserIsOn As Boolean
 
+    Private Flag4SubScrIIPositionUpdate As Boolean
+
     Private pntViewLocalXY4SRX As Point
 
     ''' <summary>
