@@ -450,6 +450,7 @@ Public Class Wdw4thumbnail
     ''' A load failure is reported the same way as a timeout.
     ''' </summary>
     Private Sub ME4VideoThumb_MediaFailed(sender As Object, e As ExceptionRoutedEventArgs) Handles ME4VideoThumb.MediaFailed
+        tmr4ThumbnailCapture.Stop()
         CauseOverTimeEvent()
         Me.Close()
     End Sub
